@@ -127,7 +127,7 @@ Public Class RichTextCreator
         rtbObj.SelectionCharOffset = suboffset
         rtbObj.SelectionFont = font2use
         rtbObj.SelectionColor = col2use
-        rtbObj.SelectedText = txtInfo + Chr(13) + Chr(10)
+        rtbObj.SelectedText = txtInfo + Chr(10)
     End Sub
 
 #End Region

@@ -7,25 +7,6 @@ using System.Threading;
 
 namespace visa32cs
 {
-    #region Event handling
-
-    [CLSCompliant(false)]
-    public delegate void Visa32EventHandler(object sender, Visa32EventArgs e);
-    public class Visa32EventArgs : EventArgs
-    {
-        private Visa32EventType _type;
-        public Visa32EventType Type { get { return _type; } }
-
-        [CLSCompliant(false)]
-        public Visa32EventArgs(Visa32EventType evttype)
-            : base()
-        {
-            _type = evttype;
-        }
-    }
-
-    #endregion
-
     public class visa32 : IDisposable
     {
         #region CLSCompliant(false) Variables
