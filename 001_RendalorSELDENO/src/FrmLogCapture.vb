@@ -4,11 +4,11 @@ Imports System.IO
 Public Class frmLogCapture
     Private Sub ClearBBP_Click(sender As System.Object, e As System.EventArgs) Handles ClearBBP.Click
         ' Clears the log on the instrument only; the display keeps its text.
-        mbSession.Write("LOGINIT BBP")
+        MT8852B_Instr.mbSession.Write("LOGINIT BBP")
     End Sub
 
     Private Sub ClearEUT_Click(sender As System.Object, e As System.EventArgs) Handles ClearEUT.Click
-        mbSession.Write("LOGINIT EUT")
+        MT8852B_Instr.mbSession.Write("LOGINIT EUT")
     End Sub
 
     Private Sub ClearBBPLogDisplay_Click(sender As System.Object, e As System.EventArgs) Handles ClearBBPLogDisplay.Click
@@ -32,8 +32,8 @@ Public Class frmLogCapture
         nTotalRead = 0
         nLineCount = 0
 
-        mbSession.Write("FRZLOG TRUE")
-        nTotalRead = mbSession.Query("LOGLINES BBP") 'Get the total log lines 
+        MT8852B_Instr.mbSession.Write("FRZLOG TRUE")
+        nTotalRead = MT8852B_Instr.mbSession.Query("LOGLINES BBP") 'Get the total log lines 
         If nTotalRead <> 0 Then
             While (nTotalRead > 0)    'Read until all log lines are fetched
                 If (nTotalRead >= 1) Then    'Read one line at a time
@@ -43,7 +43,7 @@ Public Class frmLogCapture
                 End If
                 ' The start index is zero-based and advances by the lines already read. For 3
                 ' lines the requests are READLOG BBP,0,1 then 1,1 then 2,1.
-                logLine = mbSession.Query("READLOG BBP," + CStr(nLineCount) + "," + CStr(nLinesToRead))
+                logLine = MT8852B_Instr.mbSession.Query("READLOG BBP," + CStr(nLineCount) + "," + CStr(nLinesToRead))
                 BBPLogDisplay.AppendText(logLine)
                 BBPLogDisplay.AppendText(vbCrLf)
                 nTotalRead = nTotalRead - nLinesToRead
@@ -56,7 +56,7 @@ Public Class frmLogCapture
             ' This replaces any text already shown, and Save writes this message too.
             BBPLogDisplay.Text = "NO log entries"
         End If
-        mbSession.Write("FRZLOG FALSE")
+        MT8852B_Instr.mbSession.Write("FRZLOG FALSE")
     End Sub
     ''' <summary>
     ''' Same sequence as GetBBP_Click, for the EUT log.
@@ -71,8 +71,8 @@ Public Class frmLogCapture
         nTotalRead = 0
         nLineCount = 0
 
-        mbSession.Write("FRZLOG TRUE")
-        nTotalRead = mbSession.Query("LOGLINES EUT") 'Get the total log lines 
+        MT8852B_Instr.mbSession.Write("FRZLOG TRUE")
+        nTotalRead = MT8852B_Instr.mbSession.Query("LOGLINES EUT") 'Get the total log lines 
         If nTotalRead <> 0 Then
             While (nTotalRead > 0)    'Read until all log lines are fetched
                 If (nTotalRead >= 1) Then    'Read one line at a time
@@ -80,7 +80,7 @@ Public Class frmLogCapture
                 Else
                     nLinesToRead = nTotalRead
                 End If
-                logLine = mbSession.Query("READLOG EUT," + CStr(nLineCount) + "," + CStr(nLinesToRead))
+                logLine = MT8852B_Instr.mbSession.Query("READLOG EUT," + CStr(nLineCount) + "," + CStr(nLinesToRead))
                 EUTLogDisplay.AppendText(logLine)
                 EUTLogDisplay.AppendText(vbCrLf)
                 nTotalRead = nTotalRead - nLinesToRead
@@ -90,7 +90,7 @@ Public Class frmLogCapture
         Else
             EUTLogDisplay.Text = "NO log entries"
         End If
-        mbSession.Write("FRZLOG FALSE")
+        MT8852B_Instr.mbSession.Write("FRZLOG FALSE")
     End Sub
 
     Private Sub SaveBBP_Click(sender As System.Object, e As System.EventArgs) Handles SaveBBP.Click

@@ -76,9 +76,6 @@ Partial Module ULP_Tx_Tester_Module
     Public ULPPkt As New Rendalor.SELDENO.ULPPacketStructure.ULPPacket
     Public Packet2Test As SELDENO.ULPPacketStructure.ULPPacketTypes = ULPPacketStructure.ULPPacketTypes.ULPMeasuredPktType
 
-    'Unexposed Driver Functions
-    Public Declare Function makewvfile Lib "MG37WP03.dll" Alias "?makewvfile@@YAHQAD0@Z" (ByVal szInWviParamFileName As String, ByVal szInBynaryFileName As String) As Integer
-
     Public MG3700_IPAddress As String = "192.168.0.1"
 
     Public Gpib As New VisaUtils.Util
@@ -231,6 +228,14 @@ Partial Module ULP_Tx_Tester_Module
         NormalPointer()
 
     End Sub
+
+    Public Function GetUlpMeasSize() As Integer
+
+        ' LE 1M packet time in microseconds (preamble, access address, header, payload, CRC) plus
+        ' 100. With "255": 8 + 32 + 16 + 2040 + 24 + 100 = 2220.
+        Return 8 + 32 + 16 + PayloadLength * 8 + 24 + 100
+
+    End Function
 
     Public Function GetUlpMeasSizeLR2() As Integer
 

@@ -79,7 +79,7 @@ Public Class frmCDConfig
     ''' out-of-range value. Setting e.Cancel keeps focus in the box until the entry is corrected.
     ''' Example: 1 and 10000 are accepted; 0 and 10001 are rejected.
     ''' </summary>
-    Private Sub Textbox1_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub Textbox1_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles TextBox1.Validating
         Dim res As Single
         If Single.TryParse(TextBox1.Text, res) Then
             If res < 1 Or res > 10000 Then
@@ -97,7 +97,7 @@ Public Class frmCDConfig
     ''' The low, mid and high channels share one inclusive range of 2402 to 2480 MHz. Each box is
     ''' checked on its own, and nothing here requires low &lt; mid &lt; high.
     ''' </summary>
-    Private Sub Textbox2_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub Textbox2_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles TextBox2.Validating
         Dim res As Single
         If Single.TryParse(TextBox2.Text, res) Then
             If res < 2402 Or res > 2480 Then
@@ -111,7 +111,7 @@ Public Class frmCDConfig
         End If
     End Sub
 
-    Private Sub Textbox3_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub Textbox3_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles TextBox3.Validating
         Dim res As Single
         If Single.TryParse(TextBox3.Text, res) Then
             If res < 2402 Or res > 2480 Then
@@ -125,7 +125,7 @@ Public Class frmCDConfig
         End If
     End Sub
 
-    Private Sub Textbox4_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub Textbox4_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles TextBox4.Validating
         Dim res As Single
         If Single.TryParse(TextBox4.Text, res) Then
             If res < 2402 Or res > 2480 Then
@@ -143,7 +143,7 @@ Public Class frmCDConfig
     ''' The positive and negative offset limits share one inclusive range of -250 to +250 kHz.
     ''' Either sign is accepted in both boxes.
     ''' </summary>
-    Private Sub BLE_Positive_Limit_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub BLE_Positive_Limit_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles BLE_Positive_Limit.Validating
         Dim res As Single
         If Single.TryParse(BLE_Positive_Limit.Text, res) Then
             If res < -250 Or res > 250 Then
@@ -157,7 +157,7 @@ Public Class frmCDConfig
         End If
     End Sub
 
-    Private Sub BLR_Positive_Limit_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub BLR_Positive_Limit_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles BLR_Positive_Limit.Validating
         Dim res As Single
         If Single.TryParse(BLR_Positive_Limit.Text, res) Then
             If res < -250 Or res > 250 Then
@@ -171,7 +171,7 @@ Public Class frmCDConfig
         End If
     End Sub
 
-    Private Sub CTE_Positive_Limit_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub CTE_Positive_Limit_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles CTE_Positive_Limit.Validating
         Dim res As Single
         If Single.TryParse(CTE_Positive_Limit.Text, res) Then
             If res < -250 Or res > 250 Then
@@ -185,7 +185,7 @@ Public Class frmCDConfig
         End If
     End Sub
 
-    Private Sub CTE2_Positive_Limit_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub CTE2_Positive_Limit_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles CTE2_Positive_Limit.Validating
         Dim res As Single
         If Single.TryParse(CTE2_Positive_Limit.Text, res) Then
             If res < -250 Or res > 250 Then
@@ -199,7 +199,7 @@ Public Class frmCDConfig
         End If
     End Sub
 
-    Private Sub BLE_Negative_Limit_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub BLE_Negative_Limit_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles BLE_Negative_Limit.Validating
         Dim res As Single
         If Single.TryParse(BLE_Negative_Limit.Text, res) Then
             If res < -250 Or res > 250 Then
@@ -213,7 +213,7 @@ Public Class frmCDConfig
         End If
     End Sub
 
-    Private Sub BLR_Negative_Limit_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub BLR_Negative_Limit_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles BLR_Negative_Limit.Validating
         Dim res As Single
         If Single.TryParse(BLR_Negative_Limit.Text, res) Then
             If res < -250 Or res > 250 Then
@@ -227,7 +227,7 @@ Public Class frmCDConfig
         End If
     End Sub
 
-    Private Sub CTE_Negative_Limit_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub CTE_Negative_Limit_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles CTE_Negative_Limit.Validating
         Dim res As Single
         If Single.TryParse(CTE_Negative_Limit.Text, res) Then
             If res < -250 Or res > 250 Then
@@ -241,7 +241,7 @@ Public Class frmCDConfig
         End If
     End Sub
 
-    Private Sub CTE2_Negative_Limit_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub CTE2_Negative_Limit_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles CTE2_Negative_Limit.Validating
         Dim res As Single
         If Single.TryParse(CTE2_Negative_Limit.Text, res) Then
             If res < -250 Or res > 250 Then
@@ -259,7 +259,7 @@ Public Class frmCDConfig
     ''' Initial drift and drift rate limits must be at least 1 kHz, so 0 is rejected. Example: 0.5
     ''' fails, while 1 and 90 pass.
     ''' </summary>
-    Private Sub BLE_Initial_Limit_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub BLE_Initial_Limit_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles BLE_Initial_Limit.Validating
         Dim res As Single
         If Single.TryParse(BLE_Initial_Limit.Text, res) Then
             If res < 1 Or res > 90 Then

@@ -7,16 +7,16 @@ Imports Rendalor.SELDENO.BinaryUtils.Functions
 Partial Public Class frmMain
 
 #Region "Private member variables"
-    Private PwrGraph As New PWGraph
-    Private FreqGraph As New PWGraph
+    Friend PwrGraph As New PWGraph
+    Friend FreqGraph As New PWGraph
     Private SensGraph As New PWGraph
     Private _gpib_sync_lock As New GPIB_SYNC_LOCK
-    Private FW_DLE_VALID As Boolean = False
-    Private FW_2LE_BETA_VALID As Boolean = False
-    Private FW_BLR_BETA_VALID As Boolean = False
-    Private FW_BLR_VALID As Boolean = False
-    Private FW_CTE_VALID As Boolean = False
-    Private FW_BLR_SS_VALID As Boolean = False
+    Friend FW_DLE_VALID As Boolean = False
+    Friend FW_2LE_BETA_VALID As Boolean = False
+    Friend FW_BLR_BETA_VALID As Boolean = False
+    Friend FW_BLR_VALID As Boolean = False
+    Friend FW_CTE_VALID As Boolean = False
+    Friend FW_BLR_SS_VALID As Boolean = False
     Private BT5CTRL As Boolean = False
 #End Region
 
@@ -119,7 +119,7 @@ Partial Public Class frmMain
         MT8852B_Tester.SendGPIB("SYSCFG CONFIG, RANGE, " & (cmbInputPower.SelectedIndex + 1))
     End Sub
 
-    Private Sub txtDataPktSyncWord_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub txtDataPktSyncWord_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtDataPktSyncWord.KeyPress
         e.KeyChar = HexOnly(e.KeyChar)
     End Sub
 
@@ -227,7 +227,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub ViewPacketContentsToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ViewPacketContentsToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ViewULPPacketToolStripMenuItem.Click
         With DirectCast(sender, ToolStripMenuItem)
             .Checked = Not .Checked
             ULP_Packet_Contents.Visible = .Checked

@@ -6,8 +6,6 @@ Imports Rendalor.SELDENO.SerialIO
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Private Delegate Sub ScriptFinishedDelegate()
-
 
     Private Sub ScriptFinished()
 

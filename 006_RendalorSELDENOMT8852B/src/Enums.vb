@@ -44,6 +44,13 @@ Public Enum DSPSTATUS_ENUM As Integer
     UnknownPacketTypeDecoded = 21
     ExpectedAndMeasuredPacketLengthsDiffer = 22
     InsufficientBlocksInPacketForMeasurement = 23
+    DSPOVERRANGE = OverRange
+    DSPUNDERRANGE = UnderRange
+    DSPSYNCWORDTYPEERROR = SearchingSyncWord
+    CTETYPEERROR = IncorrectPacketType
+    DSPSYNCFRQIQOVERRANGE = OverRange
+    DSPSYNCFRQIQUNDERRANGE = UnderRange
+    DSPSYNCFAIL = ErrorLocatingP0
 End Enum
 
 Public Enum EUTAddressSource As Integer
@@ -53,6 +60,17 @@ Public Enum EUTAddressSource As Integer
     EUTAddrSrcUSBADAPTOR = 3
     EUTAddrSrcUSBADAPTOR_2_Wire = 4
     EUTAddrSrcNone = 5
+    SCPI = EUTAddrSrcNone
+    NoEUTControl = EUTAddrSrcNone
+    RS_232 = EUTAddrSrcRS232
+    RS232 = EUTAddrSrcRS232
+    USB = EUTAddrSrcUSB
+    RS_232_2_WIRE = EUTAddrSrcBLE2WIRE
+    BLE2Wire = EUTAddrSrcBLE2WIRE
+    UART_USB_ADAPTOR = EUTAddrSrcUSBADAPTOR
+    USBAdaptor = EUTAddrSrcUSBADAPTOR
+    UART_USB_ADAPTOR_2_WIRE = EUTAddrSrcUSBADAPTOR_2_Wire
+    USBAdaptor_2_wire = EUTAddrSrcUSBADAPTOR_2_Wire
 End Enum
 
 Public Enum FSKBandwidth As Integer
@@ -102,6 +120,8 @@ Public Enum HCIERROR_ENUM As Integer
     DSPNotCommunicating = 95
     MaxPowerNotReached = 96
     MinPowerNotReached = 97
+    CONNECTMEASUREMENTEND_ARGERR = TimedOutWaitingForDSPMeasurements
+    LOGCTRLCMD_TIMEOUT = TimeOutOnReplyFromBBPHCI
 End Enum
 
 Public Enum PacketNumberMode As Integer
@@ -113,6 +133,10 @@ Public Enum PathOffsetModes As Integer
     OFF = 0
     FIXED = 1
     TABLE = 2
+    NoOffset = OFF
+    OFFSET_OFF = OFF
+    FixedOffset = FIXED
+    OFFSET_FIXED = FIXED
 End Enum
 
 Public Enum Ranges As Integer
@@ -131,6 +155,7 @@ End Enum
 Public Enum TXCAPTURERATE As Integer
     captureBLE = 1
     capture2LE = 2
+    RATE_1M = captureBLE
 End Enum
 
 Public Enum USBPort As Integer

@@ -386,7 +386,7 @@ Public Class LECDResult
         Return Me.Passed
     End Function
 
-    Public Overloads Function RTReport(ByVal rtb As RichTextCreator.RichTextCreator, _
+    Public Overloads Function RTReport(ByVal rtb As RichTextCreator, _
                               ByVal LimitInitOffset As Double, _
                                ByVal LimitDrift As Double, _
                                ByVal LimitRate As Double, _
@@ -394,7 +394,7 @@ Public Class LECDResult
                                ByVal BlockDuration As Double) As String
         ' A Nothing builder is replaced with a new one. Passing an existing builder appends this
         ' section to it.
-        If rtb Is Nothing Then rtb = New RichTextCreator.RichTextCreator
+        If rtb Is Nothing Then rtb = New RichTextCreator
         rtb.AddTxt(vbCrLf & "Carrier Frequency Offset and Drift" & vbCrLf, New Font("Tahoma", 8, FontStyle.Bold), Color.Black)
 
         ' Placeholders replace the values, but the limits are still printed, so both branches

@@ -54,9 +54,9 @@ Public Class LEMPConfig
         MyBase.Load()
         ' Field 3 of the reply holds the frequency in Hz. Dividing by 1e6 and rounding with CLng
         ' gives MHz, e.g. 2402000000 becomes 2402. Save appends "MHZ", so the values round-trip.
-        Me.Item(FREQS.LOWFREQ) = CLng(Double.Parse(_gpib.Query("LEMPCFG? " & _ScriptNumber & ",LRXFREQ,FREQ").Split(",")(3), locale.NumberFormat) / 1000000.0)
-        Me.Item(FREQS.MEDFREQ) = CLng(Double.Parse(_gpib.Query("LEMPCFG? " & _ScriptNumber & ",MRXFREQ,FREQ").Split(",")(3), locale.NumberFormat) / 1000000.0)
-        Me.Item(FREQS.HIGHFREQ) = CLng(Double.Parse(_gpib.Query("LEMPCFG? " & _ScriptNumber & ",HRXFREQ,FREQ").Split(",")(3), locale.NumberFormat) / 1000000.0)
+        Me(FREQS.LOWFREQ) = CLng(Double.Parse(_gpib.Query("LEMPCFG? " & _ScriptNumber & ",LRXFREQ,FREQ").Split(",")(3), locale.NumberFormat) / 1000000.0)
+        Me(FREQS.MEDFREQ) = CLng(Double.Parse(_gpib.Query("LEMPCFG? " & _ScriptNumber & ",MRXFREQ,FREQ").Split(",")(3), locale.NumberFormat) / 1000000.0)
+        Me(FREQS.HIGHFREQ) = CLng(Double.Parse(_gpib.Query("LEMPCFG? " & _ScriptNumber & ",HRXFREQ,FREQ").Split(",")(3), locale.NumberFormat) / 1000000.0)
         ' Single-value parameters carry their value in field 2 of the reply.
         Me._NumberOfPackets = CLng(Double.Parse(_gpib.Query("LEMPCFG? " & _ScriptNumber & ",NUMPKTS").Split(",")(2), locale.NumberFormat))
         Me._TxPower = Double.Parse(_gpib.Query("LEMPCFG? " & _ScriptNumber & ",TXPWR").Split(",")(2), locale.NumberFormat)
@@ -70,9 +70,9 @@ Public Class LEMPConfig
         _gpib.Write("OPMD SCRIPT")
         If _ScriptNumber > 2 Then
             MyBase.Save()
-            _gpib.Write("LEMPCFG " & _ScriptNumber & ",LRXFREQ,FREQ," & String.Format(locale.NumberFormat, "{0}", Me.Item(FREQS.LOWFREQ)) & "MHZ")
-            _gpib.Write("LEMPCFG " & _ScriptNumber & ",MRXFREQ,FREQ," & String.Format(locale.NumberFormat, "{0}", Me.Item(FREQS.MEDFREQ)) & "MHZ")
-            _gpib.Write("LEMPCFG " & _ScriptNumber & ",HRXFREQ,FREQ," & String.Format(locale.NumberFormat, "{0}", Me.Item(FREQS.HIGHFREQ)) & "MHZ")
+            _gpib.Write("LEMPCFG " & _ScriptNumber & ",LRXFREQ,FREQ," & String.Format(locale.NumberFormat, "{0}", Me(FREQS.LOWFREQ)) & "MHZ")
+            _gpib.Write("LEMPCFG " & _ScriptNumber & ",MRXFREQ,FREQ," & String.Format(locale.NumberFormat, "{0}", Me(FREQS.MEDFREQ)) & "MHZ")
+            _gpib.Write("LEMPCFG " & _ScriptNumber & ",HRXFREQ,FREQ," & String.Format(locale.NumberFormat, "{0}", Me(FREQS.HIGHFREQ)) & "MHZ")
             _gpib.Write("LEMPCFG " & _ScriptNumber & ",NUMPKTS," & String.Format(locale.NumberFormat, "{0}", _NumberOfPackets))
             _gpib.Write("LEMPCFG " & _ScriptNumber & ",FERLIM," & String.Format(locale.NumberFormat, "{0}", _TestFER))
             _gpib.Write("SCPTCFG " & _ScriptNumber & ",LEMP," & IIf(_Selected, "ON", "OFF"))

@@ -247,6 +247,7 @@ Public Class LEPRIResults
                 ' the instrument and is not derived from the per-cycle results.
                 _Passed = CBool(IIf(frms(idx) = "PASS", True, False))
             Else
+                _Valid = False
                 Return False
             End If
         Else

@@ -69,9 +69,9 @@ Public Class LEPSConfig
     Public Sub Load() Implements CommonCfg.Load
         ' Each reply is split on commas; field 3 holds the value in Hz, divided by 10^6 for MHz,
         ' e.g. 2402000000 gives 2402. A reply with fewer fields throws IndexOutOfRangeException.
-        Me.Item(FREQS.LOWFREQ) = CLng(Double.Parse(_gpib.Query("LEPSCFG? " & _ScriptNumber & ",LTXFREQ,FREQ").Split(",")(3), locale.NumberFormat) / (10 ^ 6))
-        Me.Item(FREQS.MEDFREQ) = CLng(Double.Parse(_gpib.Query("LEPSCFG? " & _ScriptNumber & ",MTXFREQ,FREQ").Split(",")(3), locale.NumberFormat) / (10 ^ 6))
-        Me.Item(FREQS.HIGHFREQ) = CLng(Double.Parse(_gpib.Query("LEPSCFG? " & _ScriptNumber & ",HTXFREQ,FREQ").Split(",")(3), locale.NumberFormat) / (10 ^ 6))
+        Me(FREQS.LOWFREQ) = CLng(Double.Parse(_gpib.Query("LEPSCFG? " & _ScriptNumber & ",LTXFREQ,FREQ").Split(",")(3), locale.NumberFormat) / (10 ^ 6))
+        Me(FREQS.MEDFREQ) = CLng(Double.Parse(_gpib.Query("LEPSCFG? " & _ScriptNumber & ",MTXFREQ,FREQ").Split(",")(3), locale.NumberFormat) / (10 ^ 6))
+        Me(FREQS.HIGHFREQ) = CLng(Double.Parse(_gpib.Query("LEPSCFG? " & _ScriptNumber & ",HTXFREQ,FREQ").Split(",")(3), locale.NumberFormat) / (10 ^ 6))
         ' This read bypasses the even and 0 to 10,000 check in NumberOfPackets.
         _NumberOfPackets = Integer.Parse(_gpib.Query("LEPSCFG? " & _ScriptNumber & ",NUMPKTS").Split(",")(2), locale.NumberFormat)
         ' Boolean.Parse accepts only true or false text; any other token throws FormatException.
@@ -118,9 +118,9 @@ Public Class LEPSConfig
 
         MyBase.Save()
 
-        _gpib.Write("LEPSCFG " & _ScriptNumber & ",LTXFREQ,FREQ," & String.Format(locale.NumberFormat, Me.Item(FREQS.LOWFREQ)) & "MHZ")
-        _gpib.Write("LEPSCFG " & _ScriptNumber & ",MTXFREQ,FREQ," & String.Format(locale.NumberFormat, Me.Item(FREQS.MEDFREQ)) & "MHZ")
-        _gpib.Write("LEPSCFG " & _ScriptNumber & ",HTXFREQ,FREQ," & String.Format(locale.NumberFormat, Me.Item(FREQS.HIGHFREQ)) & "MHZ")
+        _gpib.Write("LEPSCFG " & _ScriptNumber & ",LTXFREQ,FREQ," & String.Format(locale.NumberFormat, Me(FREQS.LOWFREQ)) & "MHZ")
+        _gpib.Write("LEPSCFG " & _ScriptNumber & ",MTXFREQ,FREQ," & String.Format(locale.NumberFormat, Me(FREQS.MEDFREQ)) & "MHZ")
+        _gpib.Write("LEPSCFG " & _ScriptNumber & ",HTXFREQ,FREQ," & String.Format(locale.NumberFormat, Me(FREQS.HIGHFREQ)) & "MHZ")
         _gpib.Write("LEPSCFG " & _ScriptNumber & ",NUMPKTS," & String.Format(locale.NumberFormat, _NumberOfPackets))
         _gpib.Write("LEPSCFG " & _ScriptNumber & ",REFPWRLIM," & String.Format(locale.NumberFormat, _TestRef))
         _gpib.Write("LEPSCFG " & _ScriptNumber & ",SLOTPWRLIM," & String.Format(locale.NumberFormat, _TestSlot))

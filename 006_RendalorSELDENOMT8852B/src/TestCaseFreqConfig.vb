@@ -29,6 +29,15 @@ Public Class TestCaseFreqConfig
         ''' SUMMARY is only a display slot. The Frequencys and FreqSelected properties reject it.
         ''' </summary>
         SUMMARY
+        LOW = LOWFREQ
+        MID = MEDFREQ
+        MIDFREQ = MEDFREQ
+        HIGH = HIGHFREQ
+        HI = HIGHFREQ
+        F1 = LOWFREQ
+        F2 = MEDFREQ
+        F3 = HIGHFREQ
+        MULTI = SUMMARY
     End Enum
 
     Public Shared Function FreqName(ByVal idx As FREQS) As String

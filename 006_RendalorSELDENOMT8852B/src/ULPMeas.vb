@@ -2,9 +2,8 @@ Imports System.Threading
 Imports NationalInstruments.VisaNS
 
 ''' <summary>
-''' Runs low energy transmitter tests on the instrument and gathers their summary results. The
-''' four result fields are not created in this class, so each must be set before its Run method
-''' or OutputRTB is called.
+''' Runs low energy transmitter tests on the instrument and gathers their summary results in the
+''' four result collections the constructor creates on the same session.
 ''' </summary>
 Public Class ULPMeas
     Private _gpib As MessageBasedSession
@@ -24,6 +23,14 @@ Public UOPResults As LEOPResults
     ''' after 200 ms, because the loop tests the limit only after each poll.
     ''' </summary>
     Private _TimeOut As TimeSpan
+
+    Public Sub New(ByVal gpib As MessageBasedSession)
+        _gpib = gpib
+        UOPResults = New LEOPResults(_gpib)
+        UICDResults = New LECDResults(_gpib)
+        UMIResults = New LEMIResults(_gpib)
+        UPSResults = New LEPSResults(_gpib)
+    End Sub
 
     Public Property ClearMeas() As Boolean
         Get
@@ -394,7 +401,7 @@ Dim RTC As New RichTextCreator
 RTC.ClrTxt()
 RTC.AddTxt("Rendalor Bluetooth low energy measurements", New Font("Tahoma", 8, FontStyle.Bold), Color.Black)
 RTC.AddTxt(CStr(Now))
-leoprtb = Me.UOPResults.Item(TestCaseFreqConfig.FREQS.SUMMARY).RTReport(RTC, 3, -6, 20)
+leoprtb = Me.UOPResults.Result(TestCaseFreqConfig.FREQS.SUMMARY).RTReport(RTC, 3, -6, 20)
         Dim str As String
         Dim slot As String
         str = _gpib.Query("SCPTSEL?")
@@ -417,17 +424,17 @@ leoprtb = Me.UOPResults.Item(TestCaseFreqConfig.FREQS.SUMMARY).RTReport(RTC, 3, 
         ' When more than one packet type reports TRUE, the first match wins, in the order LR8,
         ' BLECTE, then 2LECTE.
         If str2.Contains("TRUE") Then
-            licdrtb = Me.UICDResults.Item(TestCaseFreqConfig.FREQS.SUMMARY).RTReport(RTC, 150, 50, 19.2, 19.2, 48)
+            licdrtb = Me.UICDResults.Result(TestCaseFreqConfig.FREQS.SUMMARY).RTReport(RTC, 150, 50, 19.2, 19.2, 48)
 
         ElseIf str3.Contains("TRUE") Then
-            licdrtb = Me.UICDResults.Item(TestCaseFreqConfig.FREQS.SUMMARY).RTReport(RTC, 150, 50, 19.2, 19.2, 50)
+            licdrtb = Me.UICDResults.Result(TestCaseFreqConfig.FREQS.SUMMARY).RTReport(RTC, 150, 50, 19.2, 19.2, 50)
 
         ElseIf str4.Contains("TRUE") Then
-            licdrtb = Me.UICDResults.Item(TestCaseFreqConfig.FREQS.SUMMARY).RTReport(RTC, 150, 50, 19.2, 13.6, 50)
+            licdrtb = Me.UICDResults.Result(TestCaseFreqConfig.FREQS.SUMMARY).RTReport(RTC, 150, 50, 19.2, 13.6, 50)
         Else
             ' These default limits apply when no listed packet type is enabled or when none of
             ' those options is fitted.
-            licdrtb = Me.UICDResults.Item(TestCaseFreqConfig.FREQS.SUMMARY).RTReport(RTC, 150, 50, 20, 23, 50)
+            licdrtb = Me.UICDResults.Result(TestCaseFreqConfig.FREQS.SUMMARY).RTReport(RTC, 150, 50, 20, 23, 50)
         End If
 
         If str1.Contains("60") Or str1.Contains("35") Then
@@ -436,15 +443,15 @@ leoprtb = Me.UOPResults.Item(TestCaseFreqConfig.FREQS.SUMMARY).RTReport(RTC, 3, 
             ' The 2LE limits are exactly twice the default ones: 450/550 against 225/275, and
             ' 370 against 185. The 0.8 and 0.999 values are the same in both.
             If str5.Contains("TRUE") Then
-                lemirtb = Me.UMIResults.Item(TestCaseFreqConfig.FREQS.SUMMARY).RTReport(RTC, 450, 550, 0.8, 0.999, 370)
+                lemirtb = Me.UMIResults.Result(TestCaseFreqConfig.FREQS.SUMMARY).RTReport(RTC, 450, 550, 0.8, 0.999, 370)
             Else
-                lemirtb = Me.UMIResults.Item(TestCaseFreqConfig.FREQS.SUMMARY).RTReport(RTC, 225, 275, 0.8, 0.999, 185)
+                lemirtb = Me.UMIResults.Result(TestCaseFreqConfig.FREQS.SUMMARY).RTReport(RTC, 225, 275, 0.8, 0.999, 185)
             End If
         Else
-            lemirtb = Me.UMIResults.Item(TestCaseFreqConfig.FREQS.SUMMARY).RTReport(RTC, 225, 275, 0.8, 0.999, 185)
+            lemirtb = Me.UMIResults.Result(TestCaseFreqConfig.FREQS.SUMMARY).RTReport(RTC, 225, 275, 0.8, 0.999, 185)
         End If
         ' Power stability uses the report's own default limits.
-        lepsrtb = Me.UPSResults.Item(TestCaseFreqConfig.FREQS.SUMMARY).RTReport(RTC)
+        lepsrtb = Me.UPSResults.Result(TestCaseFreqConfig.FREQS.SUMMARY).RTReport(RTC)
         Return RTC.RichText
     End Function
 

@@ -14,14 +14,14 @@ Public Class frmMIConfig
         Try
             ' Values are written one at a time. If a later conversion or setter throws, the values
             ' written before it stay in cfg.
-            cfg.set_FreqSelected(TestCaseFreqConfig.FREQS.F1, CheckBox1.Checked)
-            cfg.set_FreqSelected(TestCaseFreqConfig.FREQS.F2, CheckBox2.Checked)
-            cfg.set_FreqSelected(TestCaseFreqConfig.FREQS.F3, CheckBox3.Checked)
+            cfg.FreqSelected(TestCaseFreqConfig.FREQS.F1) = CheckBox1.Checked
+            cfg.FreqSelected(TestCaseFreqConfig.FREQS.F2) = CheckBox2.Checked
+            cfg.FreqSelected(TestCaseFreqConfig.FREQS.F3) = CheckBox3.Checked
             ' Validation accepts decimals, but CLng rounds to the nearest whole number with halves
             ' going to even, so "2402.5" is stored as 2402.
-            cfg.set_Frequencys(TestCaseFreqConfig.FREQS.F1, CLng(TextBox2.Text))
-            cfg.set_Frequencys(TestCaseFreqConfig.FREQS.F2, CLng(TextBox3.Text))
-            cfg.set_Frequencys(TestCaseFreqConfig.FREQS.F3, CLng(TextBox4.Text))
+            cfg.Frequencys(TestCaseFreqConfig.FREQS.F1) = CLng(TextBox2.Text)
+            cfg.Frequencys(TestCaseFreqConfig.FREQS.F2) = CLng(TextBox3.Text)
+            cfg.Frequencys(TestCaseFreqConfig.FREQS.F3) = CLng(TextBox4.Text)
             cfg.NumberOfPackets = CLng(TextBox1.Text)
             ' Index 0 ("Once") maps to ONCE. Any other index, including -1 when nothing is
             ' selected, maps to CONTINUOUS. IIf returns Object, so CType is needed to get the enum
@@ -220,7 +220,7 @@ Public Class frmMIConfig
 
         ' The 2 Mbps limit boxes and their labels follow only this flag, not the enable argument.
         ' Their values are still loaded below and written back on OK either way.
-        If frmMain.FW_2LE_BETA_VALID Then
+        If Global.Rendalor.SELDENO.My.MyProject.Forms.frmMain.FW_2LE_BETA_VALID Then
             f1avgmax_2M.Enabled = True
             f1avgmin_2M.Enabled = True
             f2max_2M.Enabled = True
@@ -247,14 +247,14 @@ Public Class frmMIConfig
         End If
 
 
-        CheckBox1.Checked = cfg.get_FreqSelected(TestCaseFreqConfig.FREQS.F1)
-        CheckBox2.Checked = cfg.get_FreqSelected(TestCaseFreqConfig.FREQS.F2)
-        CheckBox3.Checked = cfg.get_FreqSelected(TestCaseFreqConfig.FREQS.F3)
+        CheckBox1.Checked = cfg.FreqSelected(TestCaseFreqConfig.FREQS.F1)
+        CheckBox2.Checked = cfg.FreqSelected(TestCaseFreqConfig.FREQS.F2)
+        CheckBox3.Checked = cfg.FreqSelected(TestCaseFreqConfig.FREQS.F3)
 
 
-        TextBox2.Text = CStr(cfg.get_Frequencys(TestCaseFreqConfig.FREQS.F1))
-        TextBox3.Text = CStr(cfg.get_Frequencys(TestCaseFreqConfig.FREQS.F2))
-        TextBox4.Text = CStr(cfg.get_Frequencys(TestCaseFreqConfig.FREQS.F3))
+        TextBox2.Text = CStr(cfg.Frequencys(TestCaseFreqConfig.FREQS.F1))
+        TextBox3.Text = CStr(cfg.Frequencys(TestCaseFreqConfig.FREQS.F2))
+        TextBox4.Text = CStr(cfg.Frequencys(TestCaseFreqConfig.FREQS.F3))
         TextBox1.Text = CStr(cfg.NumberOfPackets)
         ' This relies on the MITOGGLE values matching the item order (Once at 0, Continuous at 1).
         ' A value outside 0 to 1 makes SelectedIndex throw ArgumentOutOfRangeException.

@@ -43,6 +43,27 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("False")> _
+        Public ReadOnly Property DumpBits() As Boolean
+            Get
+                Return CType(Me("DumpBits"), Boolean)
+            End Get
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("192.168.0.1")> _
+        Public Property MG3700IPAddress() As String
+            Get
+                Return CType(Me("MG3700IPAddress"), String)
+            End Get
+            Set(ByVal value As String)
+                Me("MG3700IPAddress") = value
+            End Set
+        End Property
     End Class
 End Namespace
 
