@@ -1604,6 +1604,9 @@ Partial Module ULP_Tx_Tester_Module
             Thread.Sleep(PDC_SAMPLE_DELAY)
         Loop Until WaitOver
 
+        ' This thread's own instance: the one CloseWaitForm hides belongs to the UI thread.
+        frmWait.Hide()
+
     End Sub
 
     Public Sub NormalPointer()

@@ -108,7 +108,7 @@ Partial Public Class frmMain
                     lblStatus.Text = "Sensitivity search at " & Level & " dBm " & Paddle()
                     Sleep(250)
                 Loop
-                If False Then Exit For
+                If _abort Then Exit For
 
                 SensResults.GetResults(TestCaseFreqConfig.FREQS.LOWFREQ)
                 If Not SensResults(TestCaseFreqConfig.FREQS.LOWFREQ).Valid Then

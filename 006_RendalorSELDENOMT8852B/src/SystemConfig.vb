@@ -178,7 +178,7 @@ Public Class SystemConfig
                     EUTAddress = EUTAddressSource.EUTAddrSrcBLE2WIRE
                 Case "USBADAPTOR"
                     EUTAddress = EUTAddressSource.EUTAddrSrcUSBADAPTOR
-                Case "USBADAPTOR_2_Wire"
+                Case "USBADAPTOR_2_Wire", "USBBLE2WIRE"
                     EUTAddress = EUTAddressSource.EUTAddrSrcUSBADAPTOR_2_Wire
                 Case Else
                     EUTAddress = EUTAddressSource.EUTAddrSrcNone
@@ -217,6 +217,7 @@ Public Class SystemConfig
         ResponseString = _gpib.Query("SYSCFG? USBADAPTOR,PORT")
         If ResponseString.Contains("SYSCFG USBADAPTOR,PORT,") Then
             PortStr = ResponseString.Split(",")(2)
+            _USBPort = Val(PortStr)
             Select Case PortStr
                 Case Rendalor.SELDENO.MT8852B.USBPort.A
                     ResponseString = "A"
@@ -265,7 +266,8 @@ Public Class SystemConfig
         ' Any reply containing "ON" counts as True. Every other reply gives False.
         _StopOnTestFail = IIf(ResponseString.Contains("ON"), True, False)
         ResponseString = _gpib.Query("SYSCFG? SCPTSET, LPCONT")
-        _LoopContinuously = IIf(ResponseString.Contains("ON"), True, False)
+        ' The header itself holds "ON" (LPCONT), so only the value at the end is tested.
+        _LoopContinuously = IIf(ResponseString.Trim.EndsWith("ON"), True, False)
         ' Integer.Parse throws FormatException if the count field is not a whole number.
         _LoopCount = Integer.Parse(_gpib.Query("SYSCFG? SCPTSET, LOOPCNT").Split(",")(2).Trim)
         ' Assigns the field directly, so the ScriptNumber setter's 1 to 10 check and its commands

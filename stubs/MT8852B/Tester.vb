@@ -72,7 +72,7 @@ Public Class Tester
                 End Select
             Catch ex As Exception
                 Console.Error.WriteLine("MT8852B stand-in: " & line & ": " & ex.Message)
-                errors.Add("-200!EXECUTION ERROR " & line)
+                errors.Add("0!0!EXECUTION ERROR " & line)
                 Return Nothing
             End Try
         End SyncLock
@@ -102,7 +102,11 @@ Public Class Tester
             Case "*ESR?" : Return "0"
             Case "*INS?" : Return If(Now >= runEnd, "4", "0")
             Case "*CLS" : errors.Clear()
-            Case "*RST" : Reset()
+            Case "*RST"
+                ' The scripts (HEADER n,… for n 1-10) stay in the tester's memory; SCPTRST resets one.
+                Dim scripts = table.Where(Function(s) Regex.IsMatch(s.Key, "^\S+ (10|[1-9])(,|$)")).ToList
+                Reset()
+                scripts.ForEach(Sub(s) table(s.Key) = s.Value)
             Case "OPMD"
                 mode = n.ToUpperInvariant
                 If mode = "STEST" AndAlso tokens.Length > 1 Then singleTest = tokens(1).ToUpperInvariant
@@ -147,7 +151,7 @@ Public Class Tester
                 server.Generator.CaptureType = server.DUT.CaptureType
             Case "LEPKTGEN", "LEPKTGENX", "LESIGGEN" : PacketGenerator(tokens)
             Case "ERRLST"
-                Dim reply As String = If(errors.Count = 0, "0!0!NO ERROR", errors.Count & "!" & errors.Last)
+                Dim reply As String = If(errors.Count = 0, "0!0!NO ERROR", errors.Last)
                 errors.Clear()
                 Return reply
             Case "LOGINIT" : LogOf(n).Clear()
@@ -217,7 +221,7 @@ Public Class Tester
         Dim key As String = header & " " & String.Join(",", tokens).ToUpperInvariant
         Dim value As String = Setting(key)
         If value Is Nothing Then
-            errors.Add("-113!UNDEFINED HEADER " & key)
+            errors.Add("0!0!UNDEFINED HEADER " & key)
             Return Nothing
         End If
         Return If(tokens.Length = 0, key & value, key & "," & value)

@@ -1,0 +1,133 @@
+Imports Rendalor.SELDENO
+Imports Rendalor.SELDENO.MT8852B
+Imports Xunit
+
+''' <summary>
+''' The Script Testing tab on the tester stand-in, as the user drives it: Connect builds the script
+''' tree, its context-menu handlers act on the selected node, Run and Single Run end in
+''' ScriptFinished, which loads the results; the report is the HTML that Instrument.HTMLReport makes.
+''' </summary>
+<Collection("StandIn")>
+Public Class ScriptTabTests
+    Implements IDisposable
+
+    Private ReadOnly server As StandIn.Server
+
+    Public Sub New()
+        Dim portBase As Integer = StandIn.Server.FreePortBase()
+        Environment.SetEnvironmentVariable("VISA_PORT_BASE", CStr(portBase))
+        server = New StandIn.Server(portBase)
+        server.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        MT8852B_Tester = Nothing
+        MT8852B_Instr = Nothing
+        server.Stop()
+    End Sub
+
+    ''' <summary>This thread's default instance: the one the module's code uses.</summary>
+    Private Shared ReadOnly Property Main As frmMain
+        Get
+            Return Global.Rendalor.SELDENO.My.MyProject.Forms.frmMain
+        End Get
+    End Property
+
+    Private Shared Sub Click(ByVal button As Button)
+        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Connect on the GPIB tab, whose window a run's end is handed back to.</summary>
+    Private Shared Sub Connect()
+        Dim window As IntPtr = Main.tabGPIB.Handle
+        Main.tabcontrol.SelectedTab = Main.tabGPIB
+        Click(Main.cmdGPIBConnect)
+    End Sub
+
+    ''' <summary>Selects the node of script n, or of its test case, as a click on it does.</summary>
+    Private Shared Sub Choose(ByVal script As Integer, Optional ByVal testCase As String = Nothing)
+        Dim node As TreeNode = Main.MT8852B_View.Nodes(0).Nodes(script - 1)
+        If testCase IsNot Nothing Then node = node.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = testCase)
+        Main.MT8852B_View.SelectedNode = node
+    End Sub
+
+    ''' <summary>Waits, with the window's messages handled, until ScriptFinished has run.</summary>
+    Private Shared Function Report() As String
+        Dim watch As Stopwatch = Stopwatch.StartNew()
+        Do While ScriptRunning IsNot Nothing And watch.Elapsed.TotalSeconds < 30
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Assert.Null(ScriptRunning)
+        Return MT8852B_Tester.HTMLReport(SavedLimits)
+    End Function
+
+    <Fact>
+    Public Sub LimitSetInTheDialogStaysThroughTheTabSwitchAndFailsTheScriptRun()
+        Connect()
+        Choose(5)
+        Main.menuSelectScript.PerformClick()
+        Choose(5, "Output Power")
+        Dim dialog As frmOPConfig = Global.Rendalor.SELDENO.My.MyProject.Forms.frmOPConfig
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   If Not dialog.Visible Then Return
+                                   timer.Stop()
+                                   dialog.AvgHigh_Limit.Text = "-30"
+                                   dialog.OK_Button.PerformClick()
+                               End Sub
+        timer.Start()
+        Main.menuitemConfigTestCase.PerformClick()
+        ' The Script tab resets the tester, which keeps its scripts.
+        Main.tabcontrol.SelectedTab = Main.tabScript
+
+        Click(Main.cmdRun)
+        Dim html As String = Report()
+        Assert.Equal(5, MT8852B_Tester.System.ScriptNumber)
+        Assert.True(MT8852B_Tester.LEOPResults(TestCaseFreqConfig.FREQS.MEDFREQ).Failed)
+        Assert.Contains("&le; -30 dBm", html)
+        Assert.Contains(">Failed<", html)
+        Assert.Contains("Carrier Frequency Offset and Drift", html)
+    End Sub
+
+    <Fact>
+    Public Sub SingleRunOfATestCaseReportsThatTestAlone()
+        Connect()
+        Main.tabcontrol.SelectedTab = Main.tabScript
+        Choose(3, "Carrier & Drift")
+        Main.SingleRunToolStripMenuItem.PerformClick()
+        Dim html As String = Report()
+        Assert.Equal(3, MT8852B_Tester.System.ScriptNumber)
+        Assert.Contains("Carrier Frequency Offset and Drift", html)
+        Assert.Contains(">Passed<", html)
+        Assert.DoesNotContain("Output Power", html)
+    End Sub
+
+    <Fact>
+    Public Sub AbortEndsTheRunAsAborted()
+        Connect()
+        Main.tabcontrol.SelectedTab = Main.tabScript
+        Dim aborted As Boolean
+        AddHandler MT8852B_Tester.Script(MT8852B_Tester.System.ScriptNumber).ScriptAbortted, Sub() aborted = True
+        Click(Main.cmdRun)
+        Threading.Thread.Sleep(300)
+        Click(Main.cmdAbortScriptTestRun)
+        Report()
+        Assert.True(aborted)
+        Assert.False(Main.cmdAbortScriptTestRun.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub ReadSettingsLoadsAScriptAndDefaultRestoresItsTestCase()
+        Connect()
+        MT8852B_Tester.SendGPIB("LEMICFG 4,NUMPKTS,40")
+        Choose(4)
+        Main.menuitemLoadScript.PerformClick()
+        Assert.Equal(40L, MT8852B_Tester.Script(4).LEMIConfig.NumberOfPackets)
+        Choose(4, "Modulation Index")
+        Main.menuitemDefaultTestCase.PerformClick()
+        Assert.Equal(10L, MT8852B_Tester.Script(4).LEMIConfig.NumberOfPackets)
+        Assert.EndsWith(",10", MT8852B_Tester.QueryGPIB("LEMICFG? 4,NUMPKTS"))
+    End Sub
+
+End Class
