@@ -443,28 +443,28 @@ Partial Public Class frmMain
             End If
 
 
-            ' These checks read only the MID frequency result. They test Checked alone, not
+            ' These checks read the measurement's SUMMARY result. They test Checked alone, not
             ' Enabled as the start of the method does.
             If chkStopOnOutputPower.Checked = True And chkOutputPower.Checked = True Then
-                If ULPMeasurements.UOPResults.Result(TestCaseFreqConfig.FREQS.MID).Failed Then
+                If ULPMeasurements.UOPResults.Result(TestCaseFreqConfig.FREQS.SUMMARY).Failed Then
                     UserAbortted = True
                     MessageBox.Show("The system has stopped triggering because the output power test has failed.", "Output Power Failure", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
             End If
             If chkStopOnCarrierDrift.Checked = True And chkInitCarrier.Checked = True Then
-                If ULPMeasurements.UICDResults.Result(TestCaseFreqConfig.FREQS.MID).Failed Then
+                If ULPMeasurements.UICDResults.Result(TestCaseFreqConfig.FREQS.SUMMARY).Failed Then
                     UserAbortted = True
                     MessageBox.Show("The system has stopped triggering because the carrier drift test failed.", "Carrier Drift Failre", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
             End If
             If chkStopOnModIndex.Checked = True And chkModulation.Checked = True Then
-                If ULPMeasurements.UMIResults.Result(TestCaseFreqConfig.FREQS.MID).Failed Then
+                If ULPMeasurements.UMIResults.Result(TestCaseFreqConfig.FREQS.SUMMARY).Failed Then
                     UserAbortted = True
                     MessageBox.Show("The system has stopped triggering because the modulation index test failed.", "Modulation Index Failure", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
             End If
             If chkStopOnPowerStab.Checked = True And chkPowerStability.Checked = True Then
-                If ULPMeasurements.UPSResults.Result(TestCaseFreqConfig.FREQS.MID).Failed Then
+                If ULPMeasurements.UPSResults.Result(TestCaseFreqConfig.FREQS.SUMMARY).Failed Then
                     UserAbortted = True
                     MessageBox.Show("The system has stopped triggering because the Power Stability test test failed.", "Power Stability Failure", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If

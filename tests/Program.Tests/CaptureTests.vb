@@ -31,7 +31,7 @@ Public Class CaptureTests
         main.cmbTrigger.SelectedIndex = 1
         main.optRefPacket.Checked = True
         main.ULPPacketDetailsShown = True
-        For Each label As Label In {contents.lblSyncWord, contents.lblHeader, contents.lblLength, contents.lblPayload, contents.lblCRC}
+        For Each label As Control In {contents.lblSyncWord, contents.lblHeader, contents.lblLength, contents.lblPayload, contents.lblCRC}
             label.Text = ""
         Next
     End Sub
@@ -50,16 +50,16 @@ Public Class CaptureTests
         Return String.Join("|", contents.lblSyncWord.Text, contents.lblHeader.Text, contents.lblLength.Text, contents.lblPayload.Text, contents.lblCRC.Text)
     End Function
 
-    ''' <summary>The next file dialog shown gets this file name and closes with OK.</summary>
-    Private Shared Sub AcceptDialog(ByVal dialog As FileDialog, ByVal file As String)
+    ''' <summary>The next file dialog shown gets this file name typed in and its OK button pressed.</summary>
+    Private Shared Sub AcceptDialog(ByVal file As String)
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick,
             Sub()
-                Dim shownDialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
-                If shownDialog Is Nothing Then Return
+                Dim dialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
+                If dialog Is Nothing Then Return
                 timer.Stop()
-                dialog.FileName = file
-                shownDialog.DialogResult = DialogResult.OK
+                dialog.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                dialog.AcceptButton.PerformClick()
             End Sub
         timer.Start()
     End Sub
@@ -82,11 +82,11 @@ Public Class CaptureTests
         Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".csv")
         main.menuSaveCapData.Enabled = True
         main.menuLoadCapData.Enabled = True
-        AcceptDialog(main.SaveFileDialog, file)
+        AcceptDialog(file)
         main.menuSaveCapData.PerformClick()
         contents.lblPayload.Text = ""
         contents.lblCRC.Text = ""
-        AcceptDialog(main.OpenFileDialog, file)
+        AcceptDialog(file)
         main.menuLoadCapData.PerformClick()
         IO.File.Delete(file)
         Assert.Equal(decoded, Shown())
