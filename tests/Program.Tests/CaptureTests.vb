@@ -26,7 +26,8 @@ Public Class CaptureTests
         server.DUT.Active = True
         MT8852B_Instr = New VisaUtils.Instrument
         MT8852B_Instr.OpenInstrument("GPIB0::27::INSTR")
-        Assert.True(LoadInterpFilter())
+        ' LoadInterpFilter reads the program's folder, which under the test host is not this one.
+        InterpFilter = File.ReadAllLines(Path.Combine(Path.GetDirectoryName(GetType(CaptureTests).Assembly.Location), "InterpFilt.dat")).Skip(1).Select(Function(line) Val(line)).ToArray
         main.LE_1_Radio_TX.Checked = True
         main.cmbTrigger.SelectedIndex = 1
         main.optRefPacket.Checked = True
@@ -107,6 +108,7 @@ Public Class CaptureTests
 
     <Fact>
     Public Sub WrongAccessAddressFindsNoPacket()
+        ' No stretch of the device's burst matches this address closely enough to pass the correlator.
         main.txtDataPktSyncWord.Text = "A1B2C3D4"
         Try
             CaptureFromDevice("PRBS9", 37)
