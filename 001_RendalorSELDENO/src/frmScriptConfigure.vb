@@ -34,19 +34,19 @@ Partial Public Class frmScriptConfigure
         ScriptCfg.Offsets.FixedOffset = CDbl(Single.Parse(txtFixedOffset.Text))
         ScriptCfg.Offsets.Mode = cmbPathOffsetMode.SelectedIndex
         ScriptCfg.Offsets.TableNumber = cmbTableNumber.SelectedIndex + 1
-        ' The instrument settings below are sent only on OK, for the tester's current script
-        ' number, and are not stored in ScriptCfg.
+        ' The instrument settings below are sent only on OK, for this script, and are not stored
+        ' in ScriptCfg.
         If frmMain.FW_DLE_VALID = True Then
-            MT8852B_Tester.SendGPIB("LEPKTLEN " + CStr(MT8852B_Tester.System.ScriptNumber) & "," & scriptpayloadlength.Text)
-            MT8852B_Tester.SendGPIB("LEPKTMODE " + CStr(MT8852B_Tester.System.ScriptNumber) & "," & cmbPKTLenMode.Text)
+            MT8852B_Tester.SendGPIB("LEPKTLEN " + CStr(ScriptCfg.ScriptNumber) & "," & scriptpayloadlength.Text)
+            MT8852B_Tester.SendGPIB("LEPKTMODE " + CStr(ScriptCfg.ScriptNumber) & "," & cmbPKTLenMode.Text)
         End If
         If frmMain.FW_CTE_VALID = True Then
             If SCRIPT_CTEAUTO_Radio.Checked = True Then
                 ' Auto mode sends no time value; LECTETIME is sent only in manual mode.
-                MT8852B_Tester.SendGPIB("LECTETIMEMODE " + CStr(MT8852B_Tester.System.ScriptNumber) & ", " + "AUTO")
+                MT8852B_Tester.SendGPIB("LECTETIMEMODE " + CStr(ScriptCfg.ScriptNumber) & ", " + "AUTO")
             Else
-                MT8852B_Tester.SendGPIB("LECTETIMEMODE " + CStr(MT8852B_Tester.System.ScriptNumber) & ", " + "MANUAL")
-                MT8852B_Tester.SendGPIB("LECTETIME " + CStr(MT8852B_Tester.System.ScriptNumber) & ", " + Script_CTETime.Text)
+                MT8852B_Tester.SendGPIB("LECTETIMEMODE " + CStr(ScriptCfg.ScriptNumber) & ", " + "MANUAL")
+                MT8852B_Tester.SendGPIB("LECTETIME " + CStr(ScriptCfg.ScriptNumber) & ", " + Script_CTETime.Text)
             End If
         End If
 

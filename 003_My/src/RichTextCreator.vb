@@ -122,12 +122,21 @@ Public Class RichTextCreator
             loc = rtbObj.TextLength
         End If
 
-        rtbObj.SelectionStart = CInt(loc)
-        rtbObj.SelectionLength = txtInfo.Length
+        ' The text goes in first and is formatted once in, and only then is what the selection
+        ' replaces removed: Mono gives inserted text the font of the character before it, and
+        ' loses that character's own font if the line break after it goes first. The selection is
+        ' collapsed before it moves, which Mono needs.
+        Dim replaced As Integer = Math.Min(txtInfo.Length, rtbObj.TextLength - CInt(loc))
+        rtbObj.Select(CInt(loc), 0)
+        rtbObj.SelectedText = txtInfo + Chr(10)
+        Dim finish As Integer = rtbObj.SelectionStart
+        rtbObj.Select(CInt(loc), finish - CInt(loc))
         rtbObj.SelectionCharOffset = suboffset
         rtbObj.SelectionFont = font2use
         rtbObj.SelectionColor = col2use
-        rtbObj.SelectedText = txtInfo + Chr(10)
+        rtbObj.SelectionLength = 0
+        rtbObj.Select(finish, replaced)
+        rtbObj.SelectedText = ""
     End Sub
 
 #End Region

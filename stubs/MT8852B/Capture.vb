@@ -34,13 +34,15 @@ Public Module Capture
 
     ''' <summary>
     ''' The packet's symbols in air order: preamble, access address, PDU (header = payload pattern
-    ''' code, length, payload) least significant bit first, CRC-24 (init 555555) bit 23 first; for
-    ''' LR2 and LR8 FEC-coded, with the coded preamble.
+    ''' code, length, CTEInfo if any, payload) least significant bit first, CRC-24 (init 555555) bit
+    ''' 23 first, then the CTE if any; for LR2 and LR8 FEC-coded, with the coded preamble.
     ''' </summary>
     Private Function Burst(ByVal tx As Transmitter) As Integer()
         Dim code As Integer = Array.IndexOf({"PRBS9", "11110000", "10101010", "PRBS15", "ONES", "ZEROS", "00001111", "01010101"}, tx.Pattern)
         If code < 0 Then code = CInt(tx.Pattern)
-        Dim pdu As New List(Of Byte) From {CByte(code), CByte(tx.PayloadLength)}
+        ' A CTE packet has the header's CP bit set and its CTEInfo after the length.
+        Dim pdu As New List(Of Byte) From {CByte(code Or If(tx.CteInfo > 0, &H20, 0)), CByte(tx.PayloadLength)}
+        If tx.CteInfo > 0 Then pdu.Add(CByte(tx.CteInfo))
         If code = 0 Or code = 3 Then
             pdu.AddRange(Prbs(If(code = 0, 9, 15), If(code = 0, 4, 1), tx.PayloadLength))
         Else
@@ -80,6 +82,8 @@ Public Module Capture
             symbols.AddRange(address)
             symbols.AddRange(body)
         End If
+        ' The CTE after the CRC: a tone of 1s for CTETime x 8 us.
+        symbols.AddRange(Enumerable.Repeat(1, (tx.CteInfo And &H1F) * If(tx.Phy = "2LE", 16, 8)))
         Return symbols.ToArray
     End Function
 

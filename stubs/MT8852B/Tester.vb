@@ -320,6 +320,7 @@ Public Class Tester
                 dut.PayloadLength = CInt(Val(tokens(1)))
                 dut.Pattern = tokens(2).ToUpperInvariant
                 dut.Phy = If(tokens.Length > 3, tokens(3).ToUpperInvariant, "BLE")
+                dut.CteInfo = If(header = "ULPDUTCTETXTEST", CInt(Val(tokens(6))) Or Array.IndexOf({"AOA", "AOD1", "AOD2"}, tokens(5).ToUpperInvariant) << 6, 0)
                 dut.Active = True
                 Dim payload As Integer = Array.IndexOf({"PRBS9", "11110000", "10101010", "PRBS15", "ONES", "ZEROS"}, dut.Pattern)
                 Dim parameters As New List(Of Integer) From {CInt(Val(tokens(0))), dut.PayloadLength, If(payload < 0, CInt(Val(dut.Pattern)), payload)}

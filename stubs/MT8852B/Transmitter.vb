@@ -8,5 +8,6 @@ Public Class Transmitter
     Public Pattern As String = "PRBS9"        ' PRBS9, 10101010, 11110000, ZEROS, ONES, or an HCI payload code "0".."7"
     Public AccessAddress As UInteger = &H71764129UI
     Public LevelDbm As Double = 0
+    Public CteInfo As Integer                 ' CTEInfo byte of a CTE packet (CTETime, CTEType << 6), 0 for none
     Public CaptureType As String = "BLE"      ' last SETBLECAPTYP
 End Class

@@ -51,6 +51,17 @@ Public Class ScriptTabTests
         Main.MT8852B_View.SelectedNode = node
     End Sub
 
+    ''' <summary>Fills in the dialog once it is shown modally, as the user does.</summary>
+    Private Shared Sub WhenShown(ByVal dialog As Form, ByVal fill As Action)
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   If Not dialog.Visible Then Return
+                                   timer.Stop()
+                                   fill()
+                               End Sub
+        timer.Start()
+    End Sub
+
     ''' <summary>Waits, with the window's messages handled, until ScriptFinished has run.</summary>
     Private Shared Function Report() As String
         Dim watch As Stopwatch = Stopwatch.StartNew()
@@ -63,20 +74,32 @@ Public Class ScriptTabTests
     End Function
 
     <Fact>
+    Public Sub SetupNamesTheChosenScriptAndSetsItsPacketLength()
+        Connect()
+        Choose(4)
+        Dim dialog As frmScriptConfigure = Global.Rendalor.SELDENO.My.MyProject.Forms.frmScriptConfigure
+        WhenShown(dialog, Sub()
+                              dialog.txtName.Text = "BENCH"
+                              dialog.scriptpayloadlength.Text = "100"
+                              dialog.cmdOk.PerformClick()
+                          End Sub)
+        Main.menuitemConfigureScript.PerformClick()
+        Assert.Equal("4: BENCH", Main.MT8852B_View.SelectedNode.Text)
+        Assert.Equal("SCPTNM 4,BENCH", MT8852B_Tester.QueryGPIB("SCPTNM? 4"))
+        Assert.Equal("LEPKTLEN 4,100", MT8852B_Tester.QueryGPIB("LEPKTLEN? 4"))
+    End Sub
+
+    <Fact>
     Public Sub LimitSetInTheDialogStaysThroughTheTabSwitchAndFailsTheScriptRun()
         Connect()
         Choose(5)
         Main.menuSelectScript.PerformClick()
         Choose(5, "Output Power")
         Dim dialog As frmOPConfig = Global.Rendalor.SELDENO.My.MyProject.Forms.frmOPConfig
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   If Not dialog.Visible Then Return
-                                   timer.Stop()
-                                   dialog.AvgHigh_Limit.Text = "-30"
-                                   dialog.OK_Button.PerformClick()
-                               End Sub
-        timer.Start()
+        WhenShown(dialog, Sub()
+                              dialog.AvgHigh_Limit.Text = "-30"
+                              dialog.OK_Button.PerformClick()
+                          End Sub)
         Main.menuitemConfigTestCase.PerformClick()
         ' The Script tab resets the tester, which keeps its scripts.
         Main.tabcontrol.SelectedTab = Main.tabScript
