@@ -1560,6 +1560,7 @@ Partial Module ULP_Tx_Tester_Module
         WaitTxt = txt
 
         If WaitFormThread Is Nothing Then
+            WaitOver = False
             WaitFormThread = New Thread(AddressOf OpenWaitForm)
             WaitFormThread.Start()
         End If
@@ -1586,8 +1587,6 @@ Partial Module ULP_Tx_Tester_Module
     ''' 100 ms per step, until WaitOver is set.
     ''' </summary>
     <STAThread()> Public Sub OpenWaitForm()
-
-        WaitOver = False
 
         frmWait.Show()
 
