@@ -49,13 +49,16 @@ Public Class ResourceManager
         Return New MessageBasedSession(resourceName, client)
     End Function
 
-    ''' <summary>Lists the GPIB addresses 0-30 that accept a connection.</summary>
+    ''' <summary>
+    ''' Lists the GPIB addresses 0-30 that accept a connection. A refused one fails at once; the
+    ''' first connect in a process can take over 200 ms, so each waits up to 2 s.
+    ''' </summary>
     Public Function FindResources(ByVal expression As String) As String()
         Dim found As New List(Of String)
         For address As Integer = 0 To 30
             Using client As New TcpClient
                 Try
-                    If client.ConnectAsync(Host, PortBase + address).Wait(200) AndAlso client.Connected Then
+                    If client.ConnectAsync(Host, PortBase + address).Wait(2000) AndAlso client.Connected Then
                         found.Add("GPIB0::" & address & "::INSTR")
                     End If
                 Catch ex As AggregateException
