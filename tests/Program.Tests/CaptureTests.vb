@@ -9,20 +9,14 @@ Imports Xunit
 ''' </summary>
 <Collection("StandIn")>
 Public Class CaptureTests
-    Implements IDisposable
+    Inherits StandInTest
 
     ' The LE test packet payload PRBS9, least significant bit first.
     Private Const Prbs9Payload As String = "FF C1 FB E8 4C 90 72 8B E7 B3 51 89 63 AB 23 23 02 84 18 72 AA 61 2F 3B 51 A8 E5 37 49 FB C9 CA 0C 18 53 2C FD"
 
-    Private ReadOnly server As StandIn.Server
-    Private ReadOnly main As frmMain = Global.Rendalor.SELDENO.My.MyProject.Forms.frmMain
     Private ReadOnly contents As ULP_Packet_Contents = Global.Rendalor.SELDENO.My.MyProject.Forms.ULP_Packet_Contents
 
     Public Sub New()
-        Dim portBase As Integer = StandIn.Server.FreePortBase()
-        Environment.SetEnvironmentVariable("VISA_PORT_BASE", CStr(portBase))
-        server = New StandIn.Server(portBase)
-        server.Start()
         server.DUT.Active = True
         MT8852B_Instr = New VisaUtils.Instrument
         MT8852B_Instr.OpenInstrument("GPIB0::27::INSTR")
@@ -50,20 +44,6 @@ Public Class CaptureTests
     Private Function Shown() As String
         Return String.Join("|", contents.lblSyncWord.Text, contents.lblHeader.Text, contents.lblLength.Text, contents.lblPayload.Text, contents.lblCRC.Text)
     End Function
-
-    ''' <summary>The next file dialog shown gets this file name typed in and its OK button pressed.</summary>
-    Private Shared Sub AcceptDialog(ByVal file As String)
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick,
-            Sub()
-                Dim dialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
-                If dialog Is Nothing Then Return
-                timer.Stop()
-                dialog.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
-                dialog.AcceptButton.PerformClick()
-            End Sub
-        timer.Start()
-    End Sub
 
     <Fact>
     Public Sub CaptureDecodesThePacketTheDeviceSends()
@@ -147,10 +127,6 @@ Public Class CaptureTests
         ' An empty data packet has no payload part; LE 2M has 16 preamble symbols and CTE parts.
         Assert.Equal("Preamble:16/16 Sync Word:48/32 Header:56/8 Length:64/8 CTEInfo:72/8 CRC:96/24 CTE:256/160",
                      Walk(New PktColour(ULPPacketTypes.ULPDataCtrlReqPktType, 0, 0, 1), ULP_PART_SIZES.LE_2M_PREAMBLE, ULP_PART_SIZES.LE_CTEINFO, 160))
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        server.Stop()
     End Sub
 
 End Class

@@ -8,29 +8,11 @@ Imports Xunit
 ''' </summary>
 <Collection("StandIn")>
 Public Class ProgramJobsTests
-    Implements IDisposable
-
-    Private ReadOnly server As StandIn.Server
-    Private ReadOnly main As frmMain = Global.Rendalor.SELDENO.My.MyProject.Forms.frmMain
+    Inherits StandInTest
 
     Public Sub New()
-        Dim portBase As Integer = StandIn.Server.FreePortBase()
-        Environment.SetEnvironmentVariable("VISA_PORT_BASE", CStr(portBase))
-        server = New StandIn.Server(portBase)
-        server.Start()
         main.cmbChannelRxTests.Text = "2440 MHz"
         Click(main.cmdGPIBConnect)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        MT8852B_Tester = Nothing
-        MT8852B_Instr = Nothing
-        server.Stop()
-    End Sub
-
-    ''' <summary>Clicks a control as the user does, whether or not the form is on screen.</summary>
-    Private Shared Sub Click(ByVal control As Control)
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
     End Sub
 
     ''' <summary>Runs the action once the next modal window is shown.</summary>
@@ -139,10 +121,7 @@ Public Class ProgramJobsTests
         Assert.Contains("ULPDUTRXTEST 19" & vbCrLf, logs.BBPLogDisplay.Text)
         Assert.Contains("HCI_LE_Receiver_Test: 01 1D 20 01 13" & vbCrLf, logs.EUTLogDisplay.Text)
         Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".txt")
-        WhenShown(Sub(dialog)
-                      dialog.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
-                      dialog.AcceptButton.PerformClick()
-                  End Sub)
+        AcceptDialog(file)
         Click(logs.SaveEUT)
         Assert.Equal(logs.EUTLogDisplay.Text, IO.File.ReadAllText(file))
         IO.File.Delete(file)

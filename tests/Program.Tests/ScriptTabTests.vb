@@ -9,43 +9,17 @@ Imports Xunit
 ''' </summary>
 <Collection("StandIn")>
 Public Class ScriptTabTests
-    Implements IDisposable
-
-    Private ReadOnly server As StandIn.Server
-
-    Public Sub New()
-        Dim portBase As Integer = StandIn.Server.FreePortBase()
-        Environment.SetEnvironmentVariable("VISA_PORT_BASE", CStr(portBase))
-        server = New StandIn.Server(portBase)
-        server.Start()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        MT8852B_Tester = Nothing
-        MT8852B_Instr = Nothing
-        server.Stop()
-    End Sub
-
-    ''' <summary>This thread's default instance: the one the module's code uses.</summary>
-    Private Shared ReadOnly Property Main As frmMain
-        Get
-            Return Global.Rendalor.SELDENO.My.MyProject.Forms.frmMain
-        End Get
-    End Property
-
-    Private Shared Sub Click(ByVal button As Button)
-        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
-    End Sub
+    Inherits StandInTest
 
     ''' <summary>Connect on the GPIB tab, whose window a run's end is handed back to.</summary>
-    Private Shared Sub Connect()
+    Private Sub Connect()
         Dim window As IntPtr = Main.tabGPIB.Handle
         Main.tabcontrol.SelectedTab = Main.tabGPIB
         Click(Main.cmdGPIBConnect)
     End Sub
 
     ''' <summary>Selects the node of script n, or of its test case, as a click on it does.</summary>
-    Private Shared Sub Choose(ByVal script As Integer, Optional ByVal testCase As String = Nothing)
+    Private Sub Choose(ByVal script As Integer, Optional ByVal testCase As String = Nothing)
         Dim node As TreeNode = Main.MT8852B_View.Nodes(0).Nodes(script - 1)
         If testCase IsNot Nothing Then node = node.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = testCase)
         Main.MT8852B_View.SelectedNode = node

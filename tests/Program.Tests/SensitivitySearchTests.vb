@@ -7,16 +7,9 @@ Imports Xunit
 ''' </summary>
 <Collection("StandIn")>
 Public Class SensitivitySearchTests
-    Implements IDisposable
-
-    Private ReadOnly server As StandIn.Server
-    Private ReadOnly main As frmMain = Global.Rendalor.SELDENO.My.MyProject.Forms.frmMain
+    Inherits StandInTest
 
     Public Sub New()
-        Dim portBase As Integer = StandIn.Server.FreePortBase()
-        Environment.SetEnvironmentVariable("VISA_PORT_BASE", CStr(portBase))
-        server = New StandIn.Server(portBase)
-        server.Start()
         ' As Connect joins them: the session of the MT8852B found at address 27 drives the tester.
         MT8852B_Instr = New VisaUtils.Instrument
         MT8852B_Instr.OpenInstrument("GPIB0::27::INSTR")
@@ -25,17 +18,6 @@ Public Class SensitivitySearchTests
         main.stoppwr.Text = "-90"
         main.stepsize.Text = "1"
         main.perlimit.Text = "10"
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        MT8852B_Tester = Nothing
-        MT8852B_Instr = Nothing
-        server.Stop()
-    End Sub
-
-    ''' <summary>Clicks a button as the user does, whether or not the form is on screen.</summary>
-    Private Shared Sub Click(ByVal button As Button)
-        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
     End Sub
 
     Private Function Lines() As String()

@@ -8,16 +8,9 @@ Imports Xunit
 ''' </summary>
 <Collection("StandIn")>
 Public Class TxTabTests
-    Implements IDisposable
-
-    Private ReadOnly server As StandIn.Server
-    Private ReadOnly main As frmMain = Global.Rendalor.SELDENO.My.MyProject.Forms.frmMain
+    Inherits StandInTest
 
     Public Sub New()
-        Dim portBase As Integer = StandIn.Server.FreePortBase()
-        Environment.SetEnvironmentVariable("VISA_PORT_BASE", CStr(portBase))
-        server = New StandIn.Server(portBase)
-        server.Start()
         ' CaptureData reads the interpolation filter loaded at the start, from the program's folder.
         InterpFilter = File.ReadAllLines(Path.Combine(Path.GetDirectoryName(GetType(TxTabTests).Assembly.Location), "InterpFilt.dat")).Skip(1).Select(Function(line) Val(line)).ToArray
         ' frmMain_Load fills the channels; it is not run here, as it loads the filters from the
@@ -30,7 +23,7 @@ Public Class TxTabTests
         main.tabcontrol.SelectedTab = main.tabTxTests
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         Click(main.LE_1_Radio_TX)
         main.cmbChannel.SelectedIndex = 0
         main.txtPayloadLength.Text = "37"
@@ -38,14 +31,7 @@ Public Class TxTabTests
             box.Checked = False
         Next
         main.tabcontrol.SelectedTab = main.tabGPIB
-        MT8852B_Tester = Nothing
-        MT8852B_Instr = Nothing
-        server.Stop()
-    End Sub
-
-    ''' <summary>Clicks a control as the user does, whether or not the form is on screen.</summary>
-    Private Shared Sub Click(ByVal control As Control)
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
+        MyBase.Dispose()
     End Sub
 
     ''' <summary>
@@ -134,15 +120,7 @@ Public Class TxTabTests
     <Fact>
     Public Sub SaveTxResultsWritesTheResultsText()
         Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".txt")
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   Dim dialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
-                                   If dialog Is Nothing Then Return
-                                   timer.Stop()
-                                   dialog.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
-                                   dialog.AcceptButton.PerformClick()
-                               End Sub
-        timer.Start()
+        AcceptDialog(file)
         Click(main.saveTXresults)
         Assert.StartsWith("Rendalor Bluetooth low energy measurements", IO.File.ReadAllText(file))
         Assert.Equal(main.rtb.Text, IO.File.ReadAllText(file))

@@ -1,0 +1,44 @@
+Imports Rendalor.SELDENO
+
+''' <summary>
+''' A test of the program on its own tester stand-in, on free ports, which the VISA replacement finds
+''' through VISA_PORT_BASE; main is the program's window.
+''' </summary>
+Public MustInherit Class StandInTest
+    Implements IDisposable
+
+    Protected ReadOnly server As StandIn.Server
+    Protected ReadOnly main As frmMain = Global.Rendalor.SELDENO.My.MyProject.Forms.frmMain
+
+    Protected Sub New()
+        Dim portBase As Integer = StandIn.Server.FreePortBase()
+        Environment.SetEnvironmentVariable("VISA_PORT_BASE", CStr(portBase))
+        server = New StandIn.Server(portBase)
+        server.Start()
+    End Sub
+
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
+        MT8852B_Tester = Nothing
+        MT8852B_Instr = Nothing
+        server.Stop()
+    End Sub
+
+    ''' <summary>Clicks a control as the user does, whether or not the form is on screen.</summary>
+    Protected Shared Sub Click(ByVal control As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>The next file dialog shown gets this file name typed in and its OK button pressed.</summary>
+    Protected Shared Sub AcceptDialog(ByVal file As String)
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick,
+            Sub()
+                Dim dialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
+                If dialog Is Nothing Then Return
+                timer.Stop()
+                dialog.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                dialog.AcceptButton.PerformClick()
+            End Sub
+        timer.Start()
+    End Sub
+End Class
