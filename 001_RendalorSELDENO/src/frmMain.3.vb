@@ -50,6 +50,9 @@ Partial Public Class frmMain
             End If
         End If
 
+        ' Under Mono on X11 an update that scrolls the tree can wait for ever for an X event the
+        ' wait window's thread takes; the tree is rebuilt with updates held.
+        MT8852B_View.BeginUpdate()
         MT8852B_View.Nodes.Clear()  'clear out nodes
 
         ScriptNode = New TreeNode   'create root node which will have the same text
@@ -195,6 +198,7 @@ Partial Public Class frmMain
 
         ' Only the root is expanded, so the per-script measurement nodes start collapsed.
         MT8852B_View.Nodes(0).Expand()
+        MT8852B_View.EndUpdate()
 
     End Sub
 
