@@ -147,9 +147,10 @@ Namespace ULPPacketStructure
             Dim length As Integer = DecodeLength(preamble, cteInfo)
             pkt.Header = CByte(Value(preamble + ULP_PART_SIZES.ACCESS_ADDRESS, ULP_PART_SIZES.HEADER))
             ' The CRC covers a CTEInfo with the payload, so Payload starts with it when there is one.
+            Dim cteInfoStart As Integer = PayloadStart(preamble, cteInfo) - cteInfo
             ReDim pkt.Payload(length + cteInfo \ 8 - 1)
             For i As Integer = 0 To pkt.Payload.Length - 1
-                pkt.Payload(i) = CByte(Value(PayloadStart(preamble, cteInfo) - cteInfo + 8 * i, 8))
+                pkt.Payload(i) = CByte(Value(cteInfoStart + 8 * i, 8))
             Next
 
             If isRefPacket Then
@@ -172,7 +173,7 @@ Namespace ULPPacketStructure
 
             pkt.PacketInfo = {Value(0, preamble).ToString("X" & (preamble \ 4)), address.ToString("X8"),
                               pkt.Header.ToString("X2"), length.ToString("X2"),
-                              Value(PayloadStart(preamble, cteInfo) - cteInfo, cteInfo).ToString("X2"),
+                              Value(cteInfoStart, cteInfo).ToString("X2"),
                               BitConverter.ToString(pkt.Payload.Skip(cteInfo \ 8).ToArray).Replace("-", " "),
                               DecodeCRC(preamble, cteInfo).ToString("X6")}
             Return pkt
