@@ -15,18 +15,6 @@ Public Class ProgramJobsTests
         Click(main.cmdGPIBConnect)
     End Sub
 
-    ''' <summary>Runs the action once the next modal window is shown.</summary>
-    Private Shared Sub WhenShown(ByVal action As Action(Of Form))
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   Dim shown As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
-                                   If shown Is Nothing Then Return
-                                   timer.Stop()
-                                   action(shown)
-                               End Sub
-        timer.Start()
-    End Sub
-
     Private Sub OpenRxTab()
         main.tabcontrol.SelectedTab = main.tabGPIB
         main.tabcontrol.SelectedTab = main.tabRxTests
@@ -97,13 +85,10 @@ Public Class ProgramJobsTests
     Public Sub ContinuousRunTransmitsUntilStop()
         OpenRxTab()
         Dim sending As Boolean
-        Dim timer As New Timer With {.Interval = 500}
-        AddHandler timer.Tick, Sub()
-                                   timer.Stop()
-                                   sending = server.Generator.Active
-                                   Click(main.cmdStopRxTest)
-                               End Sub
-        timer.Start()
+        After(500, Sub()
+                       sending = server.Generator.Active
+                       Click(main.cmdStopRxTest)
+                   End Sub)
         Click(main.cmdRunRxCont)
         Assert.True(sending)
         Assert.False(server.Generator.Active)

@@ -26,7 +26,7 @@ Public Class ScriptTabTests
     End Sub
 
     ''' <summary>Fills in the dialog once it is shown modally, as the user does.</summary>
-    Private Shared Sub WhenShown(ByVal dialog As Form, ByVal fill As Action)
+    Private Shared Overloads Sub WhenShown(ByVal dialog As Form, ByVal fill As Action)
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    If Not dialog.Visible Then Return

@@ -37,12 +37,7 @@ Public Class SensitivitySearchTests
     <Fact>
     Public Sub StopEndsTheSearchEarly()
         main.startpwr.Text = "-60"
-        Dim timer As New Timer With {.Interval = 2500}
-        AddHandler timer.Tick, Sub()
-                                   timer.Stop()
-                                   Click(main.stopsens_search)
-                               End Sub
-        timer.Start()
+        After(2500, Sub() Click(main.stopsens_search))
         Dim watch As Stopwatch = Stopwatch.StartNew()
         Click(main.runsens_search)
         ' Each level takes the stand-in 1.5 s, so the 31 levels from -60 to -90 dBm would take 45 s.

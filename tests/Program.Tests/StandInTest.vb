@@ -28,17 +28,33 @@ Public MustInherit Class StandInTest
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
     End Sub
 
+    ''' <summary>Runs the action once the next modal window is shown.</summary>
+    Protected Shared Sub WhenShown(ByVal action As Action(Of Form))
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   Dim shown As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
+                                   If shown Is Nothing Then Return
+                                   timer.Stop()
+                                   action(shown)
+                               End Sub
+        timer.Start()
+    End Sub
+
     ''' <summary>The next file dialog shown gets this file name typed in and its OK button pressed.</summary>
     Protected Shared Sub AcceptDialog(ByVal file As String)
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick,
-            Sub()
-                Dim dialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
-                If dialog Is Nothing Then Return
-                timer.Stop()
-                dialog.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
-                dialog.AcceptButton.PerformClick()
-            End Sub
+        WhenShown(Sub(dialog)
+                      dialog.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                      dialog.AcceptButton.PerformClick()
+                  End Sub)
+    End Sub
+
+    ''' <summary>Runs the action once, after the given time, while the window's messages are handled.</summary>
+    Protected Shared Sub After(ByVal milliseconds As Integer, ByVal action As Action)
+        Dim timer As New Timer With {.Interval = milliseconds}
+        AddHandler timer.Tick, Sub()
+                                   timer.Stop()
+                                   action()
+                               End Sub
         timer.Start()
     End Sub
 End Class

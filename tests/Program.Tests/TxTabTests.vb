@@ -96,12 +96,7 @@ Public Class TxTabTests
 
     <Fact>
     Public Sub AbortEndsTheContinuousRun()
-        Dim timer As New Timer With {.Interval = 1500}
-        AddHandler timer.Tick, Sub()
-                                   timer.Stop()
-                                   Click(main.cmdAbortMeasurement)
-                               End Sub
-        timer.Start()
+        After(1500, Sub() Click(main.cmdAbortMeasurement))
         Click(main.cmdContMeas)
         Assert.True(UserAbortted)
         Assert.Equal({"MT8852B Connected", "True", "False"}, {main.lblStatus.Text, CStr(main.cmdCaptureOnce.Enabled), CStr(main.cmdAbortMeasurement.Enabled)})
