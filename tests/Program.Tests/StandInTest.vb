@@ -7,20 +7,14 @@ Imports Rendalor.SELDENO
 Public MustInherit Class StandInTest
     Implements IDisposable
 
-    Protected ReadOnly server As StandIn.Server
     Protected ReadOnly main As frmMain = Global.Rendalor.SELDENO.My.MyProject.Forms.frmMain
-
-    Protected Sub New()
-        Dim portBase As Integer = StandIn.Server.FreePortBase()
-        Environment.SetEnvironmentVariable("VISA_PORT_BASE", CStr(portBase))
-        server = New StandIn.Server(portBase)
-        server.Start()
-    End Sub
+    Private ReadOnly fixture As New StandInFixture
+    Protected ReadOnly server As StandIn.Server = fixture.Server
 
     Public Overridable Sub Dispose() Implements IDisposable.Dispose
         MT8852B_Tester = Nothing
         MT8852B_Instr = Nothing
-        server.Stop()
+        fixture.Dispose()
     End Sub
 
     ''' <summary>Clicks a control as the user does, whether or not the form is on screen.</summary>

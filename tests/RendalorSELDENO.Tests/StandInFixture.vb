@@ -38,8 +38,3 @@ Public Class StandInFixture
         Server.Stop()
     End Sub
 End Class
-
-<CollectionDefinition("StandIn")>
-Public Class StandInCollection
-    Implements ICollectionFixture(Of StandInFixture)
-End Class
