@@ -36,6 +36,8 @@ Public Class frmPSConfig
             Me.Close()
         Catch ex As System.ArgumentException
             MessageBox.Show(ex.Message, "Maximum Input Power Configuration Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Catch ex As System.InvalidCastException
+            MessageBox.Show(ex.Message, "Maximum Input Power Configuration Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
