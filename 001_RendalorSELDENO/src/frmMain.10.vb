@@ -114,13 +114,13 @@ Partial Public Class frmMain
                 End If
                 WaitDUTHCIcmds("Tx Test")
             End If
-            Me.Cursor = Cursors.Default
         End If
+        Me.Cursor = Cursors.Default
     End Sub
 
     Private Sub cmdRxTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRxTest.Click
-        ' This follows the same end-then-start order as the Tx test. Here the cursor is restored
-        ' after the If, so it is also reset when the end step fails.
+        ' This follows the same end-then-start order as the Tx test. As there, the cursor is
+        ' restored after the If, so it is also reset when the end step fails.
         HCIErrorTimeoutFlag = False
         Me.Cursor = Cursors.WaitCursor
         MT8852B_Tester.QueryGPIB("ULPDUTTSTEND")
