@@ -159,6 +159,7 @@ Partial Public Class frmMain
             ' This is a separate session at fixed GPIB address 26, independent of MT8852B_Tester.
             myVisa = New visa32
             myVisa.Open("GPIB0::26::INSTR")
+            Try
             myVisa.Clear()
             myVisa.Write("OPMD LESIGGEN")
             Dim getAck As Boolean = False
@@ -222,6 +223,9 @@ Partial Public Class frmMain
                 End If
 
             End While
+            Finally
+                myVisa.Dispose()
+            End Try
         End If
 
         ' Deal with a change in the time period
