@@ -324,7 +324,7 @@ Partial Public Class frmMain
                 packets = CLng(tmr.ElapsedMilliseconds * 1000 / CDbl(Long.Parse(Spacing_uSec)))
                 lblRxTestInfo.Text = "Transmitting Bluetooth low energy packets continuously" & vbCrLf & _
                                     "at " & RFDelay.ToString & " dBm" & vbCrLf + vbCrLf + _
-                                    packets.ToString & " packets transmitted in " & Format(tmr.Elapsed.Minutes, "##0") & " minute(s), " & Format(tmr.Elapsed.Seconds, "#0").PadLeft(2, CChar(" ")) & " seconds."
+                                    packets.ToString & " packets transmitted in " & Format(Fix(tmr.Elapsed.TotalMinutes), "##0") & " minute(s), " & Format(tmr.Elapsed.Seconds, "#0").PadLeft(2, CChar(" ")) & " seconds."
                 ' DoEvents keeps the form responsive and lets the Stop click through. Sleep limits
                 ' updates to about ten per second.
                 Application.DoEvents()
@@ -344,7 +344,7 @@ Partial Public Class frmMain
                 ' warning.
                 TestTime = New TimeSpan(0, 0, 0, 0, timeout - tmr.ElapsedMilliseconds)
                 lblRxTestInfo.Text = "Transmitting " & FormatNumber(NFrames, 0) & " packets from MT8852B" & vbCrLf & _
-                                    "at " & PowerLevel.Text & " dBm" & vbCrLf + vbCrLf + _
+                                    "at " & RFDelay.ToString & " dBm" & vbCrLf + vbCrLf + _
                                     "Completing in" & _
                                     IIf(TestTime.Hours > 0, " " & TestTime.Hours & " hour,", "") & _
                                     IIf(TestTime.Minutes > 1, " " & TestTime.Minutes & " minutes and", _
