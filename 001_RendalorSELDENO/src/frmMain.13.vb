@@ -433,8 +433,8 @@ Partial Public Class frmMain
         Dim tempolimit As Single
 
         If Single.TryParse(perlimit.Text, tempolimit) Then
-            ' Only negative values cancel here.
-            If tempolimit < 0 Then
+            ' Values below 0 or above 100 cancel here.
+            If tempolimit < 0 Or tempolimit > 100 Then
                 e.Cancel = True
             End If
         Else
@@ -504,8 +504,9 @@ Partial Public Class frmMain
 
         If e.Cancel Then
             MessageBox.Show("Payload Length must be between 2 and 255.", "Invalid Entry", MessageBoxButtons.OK)
+            Exit Sub
         End If
-        ' This step runs after the message, whether or not the check above cancelled. Each radio
+        ' This step runs only when the check above did not cancel. Each radio
         ' overwrites Spacing, so if more than one were checked the last match would win.
         If LE_1_Radio_RX.Checked Then
             ' Spacing is rounded up to a whole multiple of 625 us, the smallest value
@@ -536,8 +537,8 @@ Partial Public Class frmMain
         Dim tempstep As Single
 
         If Single.TryParse(stepsize.Text, tempstep) Then
-            ' Only an exact zero cancels here.
-            If tempstep = 0 Then
+            ' Zero or negative values cancel here.
+            If tempstep <= 0 Then
                 e.Cancel = True
             End If
         Else
