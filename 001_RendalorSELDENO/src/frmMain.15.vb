@@ -159,9 +159,9 @@ Partial Public Class frmMain
 
         pkt = New MG3700(sample_rate, FM_Mod)
         Try
-            ' Val does not throw on text that is not a number. It reads any leading number and
-            ' yields 0 when there is none.
-            pkt.InterPacketInterval = Val(InputBox("Enter total packet and inter-packet interval time in ms", "Total Time", "1.25"))
+            ' Double.Parse reads a decimal point, as Val did, and throws on text that is not a
+            ' number, including the empty string from Cancel, which is reported below.
+            pkt.InterPacketInterval = Double.Parse(InputBox("Enter total packet and inter-packet interval time in ms", "Total Time", "1.25"), System.Globalization.CultureInfo.InvariantCulture)
         Catch e As Exception
             MessageBox.Show("Inter-Packet Interval value invalid.  Enter a value which can be converted to a double precision floating point number", "Invalid Entry", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
@@ -264,10 +264,10 @@ Partial Public Class frmMain
         CTE_Slot2_CheckBox.Checked = True
     End Sub
 
-    Private Sub PAD_Mode_ComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PAD_Mode_ComboBox.Click
+    Private Sub PAD_Mode_ComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PAD_Mode_ComboBox.SelectionChangeCommitted
         If PAD_Mode_ComboBox.Text = "OFF" Then
             If Double.Parse(startpwr.Text) < -90 Then
-                stoppwr.Text = -90
+                startpwr.Text = -90
             End If
         End If
         If PAD_Mode_ComboBox.Text = "ON" Then
