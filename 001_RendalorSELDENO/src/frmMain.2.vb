@@ -135,6 +135,7 @@ Partial Public Class frmMain
 
         If OpenFileDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
             fr = New IO.StreamReader(OpenFileDialog.FileName)
+            Try
             VersionString = fr.ReadLine()
 
             ' Only files whose first line matches this header exactly are read; the save handler
@@ -165,18 +166,18 @@ Partial Public Class frmMain
                             RawSamples.MagSamples(LoopCount) = DataArray(2)
                         ' Both values were split, e.g. "7,1,25,-3,5" reads as 1.25 and -3.5.
                         Case 5
-                            RawSamples.FreqSamples(LoopCount) = Single.Parse(String.Format("{0}.{1}", DataArray(1), DataArray(2)))
-                            RawSamples.MagSamples(LoopCount) = Single.Parse(String.Format("{0}.{1}", DataArray(3), DataArray(4)))
+                            RawSamples.FreqSamples(LoopCount) = Single.Parse(String.Format("{0}.{1}", DataArray(1), DataArray(2)), System.Globalization.CultureInfo.InvariantCulture)
+                            RawSamples.MagSamples(LoopCount) = Single.Parse(String.Format("{0}.{1}", DataArray(3), DataArray(4)), System.Globalization.CultureInfo.InvariantCulture)
                         ' Only one value was split: a third field above 10 is taken as the
                         ' frequency's fraction, otherwise the frequency is whole and the magnitude
                         ' carries the fraction.
                         Case 4
                             If DataArray(2) > 10 Then
-                                RawSamples.FreqSamples(LoopCount) = Single.Parse(String.Format("{0}.{1}", DataArray(1), DataArray(2)))
-                                RawSamples.MagSamples(LoopCount) = Single.Parse(String.Format("{0}.0", DataArray(3)))
+                                RawSamples.FreqSamples(LoopCount) = Single.Parse(String.Format("{0}.{1}", DataArray(1), DataArray(2)), System.Globalization.CultureInfo.InvariantCulture)
+                                RawSamples.MagSamples(LoopCount) = Single.Parse(String.Format("{0}.0", DataArray(3)), System.Globalization.CultureInfo.InvariantCulture)
                             Else
-                                RawSamples.FreqSamples(LoopCount) = Single.Parse(String.Format("{0}.0", DataArray(1)))
-                                RawSamples.MagSamples(LoopCount) = Single.Parse(String.Format("{0}.{1}", DataArray(2), DataArray(3)))
+                                RawSamples.FreqSamples(LoopCount) = Single.Parse(String.Format("{0}.0", DataArray(1)), System.Globalization.CultureInfo.InvariantCulture)
+                                RawSamples.MagSamples(LoopCount) = Single.Parse(String.Format("{0}.{1}", DataArray(2), DataArray(3)), System.Globalization.CultureInfo.InvariantCulture)
                             End If
                     End Select
                 Next
@@ -194,7 +195,9 @@ Partial Public Class frmMain
             Else
                 MessageBox.Show("Invalid data file.", "Load Captured Data Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
-            fr.Close()
+            Finally
+                fr.Close()
+            End Try
         End If
     End Sub
 
