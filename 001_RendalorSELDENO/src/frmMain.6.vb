@@ -250,14 +250,20 @@ Partial Public Class frmMain
             ' Update meas settings
             ULP_Tx_Tester_Module.ULPMeasurements.SyncWord = txtDataPktSyncWord.Text
             ' CUInt throws on empty, negative or non-numeric text, or on values above
-            ' UInt32.MaxValue. These conversions happen before the Try, so such input ends the
-            ' method with the buttons still disabled.
-            ULP_Tx_Tester_Module.ULPMeasurements.NumberOfPackets = CUInt(txtTotalPackets.Text)
-            ' Requests that earlier results be cleared before this run's measurements.
-            ULP_Tx_Tester_Module.ULPMeasurements.ClearMeas = True
-            ULP_Tx_Tester_Module.ULPMeasurements.payloadlength = CUInt(txtPayloadLength.Text)
-            ULP_Tx_Tester_Module.ULPMeasurements.CTEType = CTEType.Text
-            ULP_Tx_Tester_Module.ULPMeasurements.CTELength = CUInt(txtCTELength.Text)
+            ' UInt32.MaxValue. Such input is reported and the method ends with the buttons
+            ' enabled again.
+            Try
+                ULP_Tx_Tester_Module.ULPMeasurements.NumberOfPackets = CUInt(txtTotalPackets.Text)
+                ' Requests that earlier results be cleared before this run's measurements.
+                ULP_Tx_Tester_Module.ULPMeasurements.ClearMeas = True
+                ULP_Tx_Tester_Module.ULPMeasurements.payloadlength = CUInt(txtPayloadLength.Text)
+                ULP_Tx_Tester_Module.ULPMeasurements.CTEType = CTEType.Text
+                ULP_Tx_Tester_Module.ULPMeasurements.CTELength = CUInt(txtCTELength.Text)
+            Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+                MessageBox.Show(ex.Message, "Invalid Setting", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                Buttons(True)
+                Exit Sub
+            End Try
             ' The long-range selections use the BLR test data setting. All others use ULP.
             If BLR_2_Radio_TX.Checked Or BLR_8_Radio_TX.Checked Then
                 MT8852B_Tester.SendGPIB("SERVTDATA BLR")
