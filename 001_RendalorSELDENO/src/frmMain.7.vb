@@ -101,6 +101,7 @@ Partial Public Class frmMain
                     System.Threading.Thread.Sleep(100)
                 End If
             End While
+            MT8852BVisaObject.Dispose()
         End If
 
         ' Handle the DUT HCI control
@@ -324,9 +325,9 @@ Partial Public Class frmMain
 
             txtCapturePeriod_Validating(sender, cn)
 
-            ' If validation cancels, Time_Period keeps its previous value and the text box is
-            ' rewritten from it below.
-            If Not cn.Cancel Then
+            ' If validation cancels, or the box already shows the applied period, Time_Period keeps
+            ' its previous value and the text box is rewritten from it below.
+            If Not cn.Cancel AndAlso txtCapturePeriod.Text <> CStr(System.Math.Round(Time_Period * 1000, 3)) Then
                 If Double.TryParse(txtCapturePeriod.Text, Time_Period) Then
                     ' Adds 0.1 ms to the typed milliseconds before converting, e.g. 2 ms becomes
                     ' 2.1 ms, which is 0.0021 s.
