@@ -305,9 +305,9 @@ Partial Public Class frmMain
                     Catch gpibEx2 As Visa32Exception
                         If gpibEx2.ErrorCode = &HBFFF0015UI Then
                         Else
-                            ' Shows the message of the first timeout exception, not of this read.
+                            ' Shows the message of the exception raised by this read.
                             ' Exit Function returns False because the result was never set.
-                            MessageBox.Show(gpibEx.Message, "HCI " + cmdtxt + " Command Acknowledge", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            MessageBox.Show(gpibEx2.Message, "HCI " + cmdtxt + " Command Acknowledge", MessageBoxButtons.OK, MessageBoxIcon.Error)
                             ConfigureSystem(True)
                             Me.Cursor = Cursors.Default
                             Buttons(True)
