@@ -111,7 +111,7 @@ Public Class PRBS
         Next i
         ' The feedback bit enters at bit Term-1 as the register shifts right.
         res <<= (terms(0) - 1)
-        PRBSGen >>= 1
+        PRBSGen = (PRBSGen >> 1) And Long.MaxValue
         PRBSGen = PRBSGen Or res
         ' A zero seed yields only zeros.
         Return (PRBSGen And 1)
