@@ -76,6 +76,10 @@ Public Class Instrument
         Catch ic As InvalidCastException
             Throw ic
         Catch ex As Exception
+            If mbSession IsNot Nothing Then
+                CType(mbSession, VisaNS.Session).Dispose()
+                mbSession = Nothing
+            End If
             Throw ex
         End Try
     End Function
@@ -90,8 +94,8 @@ Public Class Instrument
             If mods.GetUpperBound(0) > 0 Then
                 sManufacturer = mods(0)
                 sModel = mods(1)
-                sSerial = mods(2)
-                sVersion = mods(3)
+                sSerial = If(mods.GetUpperBound(0) > 1, mods(2), Nothing)
+                sVersion = If(mods.GetUpperBound(0) > 2, mods(3), Nothing)
                 GetIDN = True
             Else
                 GetIDN = False
@@ -137,6 +141,8 @@ Public Class Util
                         ' Keyed by serial, so a second instrument reporting the same serial makes
                         ' Add throw, which ends the scan and returns -1.
                         Instruments.Add(myInstrument, myInstrument.Serial)
+                    Else
+                        CType(myInstrument.mbSession, VisaNS.Session).Dispose()
                     End If
                 End If
             Next
