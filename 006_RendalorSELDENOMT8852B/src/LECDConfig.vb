@@ -197,21 +197,21 @@ Public Class LECDConfig
             ' CTE limits are written only when option 37 is present. Otherwise the instrument
             ' keeps its own values.
             If strOption.Contains("37") Then
-                _gpib.Write("LEICDCFG " & _ScriptNumber & ",MXPOSCTELIM," & String.Format(locale.NumberFormat, _TestCTEMaxPosOffset) & "KHZ")
-                _gpib.Write("LEICDCFG " & _ScriptNumber & ",MXNEGCTELIM," & String.Format(locale.NumberFormat, _TestCTEMaxNegOffset) & "KHZ")
-                _gpib.Write("LEICDCFG " & _ScriptNumber & ",DFTBLECTERATE," & String.Format(locale.NumberFormat, _TestCTEDriftRate) & "KHZ")
-                _gpib.Write("LEICDCFG " & _ScriptNumber & ",DFTBLECTELIM," & String.Format(locale.NumberFormat, _TestCTEDrift) & "KHZ")
+                _gpib.Write("LEICDCFG " & _ScriptNumber & ",MXPOSCTELIM," & String.Format(locale.NumberFormat, "{0}", _TestCTEMaxPosOffset) & "KHZ")
+                _gpib.Write("LEICDCFG " & _ScriptNumber & ",MXNEGCTELIM," & String.Format(locale.NumberFormat, "{0}", _TestCTEMaxNegOffset) & "KHZ")
+                _gpib.Write("LEICDCFG " & _ScriptNumber & ",DFTBLECTERATE," & String.Format(locale.NumberFormat, "{0}", _TestCTEDriftRate) & "KHZ")
+                _gpib.Write("LEICDCFG " & _ScriptNumber & ",DFTBLECTELIM," & String.Format(locale.NumberFormat, "{0}", _TestCTEDrift) & "KHZ")
 
-                _gpib.Write("LEICDCFG " & _ScriptNumber & ",MXPOS2CTELIM," & String.Format(locale.NumberFormat, _TestCTE2MaxPosOffset) & "KHZ")
-                _gpib.Write("LEICDCFG " & _ScriptNumber & ",MXNEG2CTELIM," & String.Format(locale.NumberFormat, _TestCTE2MaxNegOffset) & "KHZ")
-                _gpib.Write("LEICDCFG " & _ScriptNumber & ",DFTBLE2CTERATE," & String.Format(locale.NumberFormat, _TestCTE2DriftRate) & "KHZ")
-                _gpib.Write("LEICDCFG " & _ScriptNumber & ",DFTBLE2CTELIM," & String.Format(locale.NumberFormat, _TestCTE2Drift) & "KHZ")
+                _gpib.Write("LEICDCFG " & _ScriptNumber & ",MXPOS2CTELIM," & String.Format(locale.NumberFormat, "{0}", _TestCTE2MaxPosOffset) & "KHZ")
+                _gpib.Write("LEICDCFG " & _ScriptNumber & ",MXNEG2CTELIM," & String.Format(locale.NumberFormat, "{0}", _TestCTE2MaxNegOffset) & "KHZ")
+                _gpib.Write("LEICDCFG " & _ScriptNumber & ",DFTBLE2CTERATE," & String.Format(locale.NumberFormat, "{0}", _TestCTE2DriftRate) & "KHZ")
+                _gpib.Write("LEICDCFG " & _ScriptNumber & ",DFTBLE2CTELIM," & String.Format(locale.NumberFormat, "{0}", _TestCTE2Drift) & "KHZ")
             End If
 
-            _gpib.Write("LEICDCFG " & _ScriptNumber & ",MXPOSLIM," & String.Format(locale.NumberFormat, _TestMaxPosOffset) & "KHZ")
-            _gpib.Write("LEICDCFG " & _ScriptNumber & ",MXNEGLIM," & String.Format(locale.NumberFormat, _TestMaxNegOffset) & "KHZ")
-            _gpib.Write("LEICDCFG " & _ScriptNumber & ",DFTBLERATE," & String.Format(locale.NumberFormat, _TestDriftRate) & "KHZ")
-            _gpib.Write("LEICDCFG " & _ScriptNumber & ",DFTBLELIM," & String.Format(locale.NumberFormat, _TestDrift) & "KHZ")
+            _gpib.Write("LEICDCFG " & _ScriptNumber & ",MXPOSLIM," & String.Format(locale.NumberFormat, "{0}", _TestMaxPosOffset) & "KHZ")
+            _gpib.Write("LEICDCFG " & _ScriptNumber & ",MXNEGLIM," & String.Format(locale.NumberFormat, "{0}", _TestMaxNegOffset) & "KHZ")
+            _gpib.Write("LEICDCFG " & _ScriptNumber & ",DFTBLERATE," & String.Format(locale.NumberFormat, "{0}", _TestDriftRate) & "KHZ")
+            _gpib.Write("LEICDCFG " & _ScriptNumber & ",DFTBLELIM," & String.Format(locale.NumberFormat, "{0}", _TestDrift) & "KHZ")
 
             Dim strModel As String = ""
             Dim strVersion As String = ""
@@ -233,16 +233,16 @@ Public Class LECDConfig
             ' only when it matches.
             If CTE = True Then
                 If strOption.Contains("37") Then
-                    _gpib.Write("LEICDCFG " & _ScriptNumber & ",INITDFTBLECTERATE," & String.Format(locale.NumberFormat, _TestCTEInitialDriftRate) & "KHZ")
-                    _gpib.Write("LEICDCFG " & _ScriptNumber & ",INITDFTBLE2CTERATE," & String.Format(locale.NumberFormat, _TestCTE2InitialDriftRate) & "KHZ")
+                    _gpib.Write("LEICDCFG " & _ScriptNumber & ",INITDFTBLECTERATE," & String.Format(locale.NumberFormat, "{0}", _TestCTEInitialDriftRate) & "KHZ")
+                    _gpib.Write("LEICDCFG " & _ScriptNumber & ",INITDFTBLE2CTERATE," & String.Format(locale.NumberFormat, "{0}", _TestCTE2InitialDriftRate) & "KHZ")
                 End If
-                _gpib.Write("LEICDCFG " & _ScriptNumber & ",INITDFTBLERATE," & String.Format(locale.NumberFormat, _TestInitialBLEDriftRate) & "KHZ")
+                _gpib.Write("LEICDCFG " & _ScriptNumber & ",INITDFTBLERATE," & String.Format(locale.NumberFormat, "{0}", _TestInitialBLEDriftRate) & "KHZ")
                 If strOption.Contains("61") Or strOption.Contains("62") Or strOption.Contains("36") Then
-                    _gpib.Write("LEICDCFG " & _ScriptNumber & ",MXPOSLRLIM," & String.Format(locale.NumberFormat, _TestBLRMaxPosOffset) & "KHZ")
-                    _gpib.Write("LEICDCFG " & _ScriptNumber & ",MXNEGLRLIM," & String.Format(locale.NumberFormat, _TestBLRMaxNegOffset) & "KHZ")
-                    _gpib.Write("LEICDCFG " & _ScriptNumber & ",INITDFTBLELRRate," & String.Format(locale.NumberFormat, _TestInitialBLRDriftRate) & "KHZ")
-                    _gpib.Write("LEICDCFG " & _ScriptNumber & ",DFTBLELRRATE," & String.Format(locale.NumberFormat, _TestBLRDriftRate) & "KHZ")
-                    _gpib.Write("LEICDCFG " & _ScriptNumber & ",DFTBLELRLIM," & String.Format(locale.NumberFormat, _TestBLRDrift) & "KHZ")
+                    _gpib.Write("LEICDCFG " & _ScriptNumber & ",MXPOSLRLIM," & String.Format(locale.NumberFormat, "{0}", _TestBLRMaxPosOffset) & "KHZ")
+                    _gpib.Write("LEICDCFG " & _ScriptNumber & ",MXNEGLRLIM," & String.Format(locale.NumberFormat, "{0}", _TestBLRMaxNegOffset) & "KHZ")
+                    _gpib.Write("LEICDCFG " & _ScriptNumber & ",INITDFTBLELRRate," & String.Format(locale.NumberFormat, "{0}", _TestInitialBLRDriftRate) & "KHZ")
+                    _gpib.Write("LEICDCFG " & _ScriptNumber & ",DFTBLELRRATE," & String.Format(locale.NumberFormat, "{0}", _TestBLRDriftRate) & "KHZ")
+                    _gpib.Write("LEICDCFG " & _ScriptNumber & ",DFTBLELRLIM," & String.Format(locale.NumberFormat, "{0}", _TestBLRDrift) & "KHZ")
                 End If
             End If
 
