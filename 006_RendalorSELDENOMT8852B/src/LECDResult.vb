@@ -105,6 +105,7 @@ Public Class LECDResult
         'This function is used to parse an ASCII result string into
         'the individual parameter properties.
         Dim temp() As String = txt.Split(",")
+        Me._InitialDrift = 0
 
         ' Cases are tried top to bottom and the first true one wins. Split always returns at least
         ' one element, so temp(0) can be read even for an empty line.
@@ -142,7 +143,7 @@ Public Class LECDResult
                 Me._Passed = IIf(temp(10) = "PASS", True, False)
 
             ' Tags ending in 1 add field 11, the initial drift. The 11-field tags leave
-            ' InitialDrift at whatever an earlier call stored, or at zero on a new object.
+            ' InitialDrift at zero.
             Case temp.Length = 12 And temp(0) = "LEICD1"
                 Me._valid = IIf(temp(1) = "TRUE", True, False)
                 Me._AvgFn = Double.Parse(temp(2), locale.NumberFormat)
@@ -197,7 +198,7 @@ Public Class LECDResult
                 Me._failed = Integer.Parse(temp(9), locale.NumberFormat)
 
             ' X tags ending in 1 add field 12 as the initial drift. The X tags without it leave
-            ' InitialDrift unchanged.
+            ' InitialDrift at zero.
             Case temp.Length = 13 And temp(0) = "XLEICD1"
                 Me._valid = IIf(temp(2) = "TRUE", True, False)
                 Me._AvgFn = Double.Parse(temp(3), locale.NumberFormat)
@@ -374,12 +375,14 @@ Public Class LECDResult
                 Me._failed = Integer.Parse(temp(9), locale.NumberFormat)
                 Me._InitialDrift = Double.Parse(temp(12), locale.NumberFormat)
 
-            ' Only the valid and pass flags are cleared here. Measured values and counts from the
-            ' previous successful call remain. The reports show placeholders for the measurements,
-            ' but HTMLReport still prints the old failed and tested counts.
+            ' Only the valid and pass flags and the counts are cleared here. Measured values from
+            ' the previous successful call remain. The reports show placeholders for the
+            ' measurements, and HTMLReport prints zero failed and tested counts.
             Case Else
                 Me._valid = False
                 Me._Passed = False
+                Me._failed = 0
+                Me._tested = 0
                 Return False   'Bad Data
         End Select
 
@@ -454,8 +457,8 @@ Public Class LECDResult
 
             'Initial BLE Drift Rate
             rtb.AddTxt("Initial Drift Rate: ", New Font("Tahoma", 8, FontStyle.Regular), Color.Black)
-            ' Shows InitialDrift, which is zero or left from an earlier line when the parsed
-            ' format had no trailing initial drift field.
+            ' Shows InitialDrift, which is zero when the parsed format had no trailing initial
+            ' drift field.
             rtb.SLTxt(Math.Round(Me._InitialDrift / 1000, 1) & " kHz", New Font("Tahoma", 8, FontStyle.Bold), Color.Black)
             rtb.SLTxt(".  Limit: <", New Font("Tahoma", 8, FontStyle.Regular), Color.Black)
             rtb.SLTxt(" " & limitInitialBLEDriftRate & " kHz" & vbCrLf)

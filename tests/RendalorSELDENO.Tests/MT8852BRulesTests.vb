@@ -29,7 +29,7 @@ Public Class MT8852BRulesTests
         Assert.Equal(9000.0, r.InitialDrift)
         Assert.True(r.SetResult("XLEICD,Cell A,TRUE,100,200,-300,400,500,600,0,10,PASS"))
         Assert.Equal(600.0, r.Drift)
-        Assert.Equal(9000.0, r.InitialDrift)
+        Assert.Equal(0.0, r.InitialDrift)
         Assert.False(r.SetResult("LEICD0,TRUE,-1500,2000,-3000,12000,5000,18000,0,10,PASS,9000"))
         Assert.False(r.Valid)
         Assert.False(r.SetResult("LEICD9,TRUE,-1500,2000,-3000,12000,5000,18000,0,10,PASS"))
