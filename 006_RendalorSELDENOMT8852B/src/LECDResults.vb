@@ -471,9 +471,8 @@ Public Class LECDResults
             CELR8Packet = _gpib.Query("LEICDCFG? " & cPort & ", LEPKTTYPE,LR8")
         End If
 
-        ' This check reads OptionList, the list stored by GetResults, not OptionList1.
-        ' GetResults must have run before this, or OptionList is Nothing.
-        If OptionList.Contains("37") Then
+        ' This check reads OptionList1, the list just read above.
+        If OptionList1.Contains("37") Then
             CEBlePacket = _gpib.Query("LEICDCFG? " & cPort & ", LEPKTTYPE,BLECTE")
             CE2LeCTE = _gpib.Query("LEICDCFG? " & cPort & ", LEPKTTYPE,2LECTE")
         End If
