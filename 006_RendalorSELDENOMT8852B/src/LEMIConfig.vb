@@ -85,22 +85,22 @@ Public Class LEMIConfig
         ' first.
         If (_ScriptNumber < 3) Then Exit Sub
         MyBase.Save()
-        _gpib.Write("LEMICFG " & _ScriptNumber & ",LTXFREQ,FREQ," & String.Format(locale.NumberFormat, Me(FREQS.LOWFREQ)) & "MHZ")
-        _gpib.Write("LEMICFG " & _ScriptNumber & ",MTXFREQ,FREQ," & String.Format(locale.NumberFormat, Me(FREQS.MEDFREQ)) & "MHZ")
-        _gpib.Write("LEMICFG " & _ScriptNumber & ",HTXFREQ,FREQ," & String.Format(locale.NumberFormat, Me(FREQS.HIGHFREQ)) & "MHZ")
+        _gpib.Write("LEMICFG " & _ScriptNumber & ",LTXFREQ,FREQ," & String.Format(locale.NumberFormat, "{0}", Me(FREQS.LOWFREQ)) & "MHZ")
+        _gpib.Write("LEMICFG " & _ScriptNumber & ",MTXFREQ,FREQ," & String.Format(locale.NumberFormat, "{0}", Me(FREQS.MEDFREQ)) & "MHZ")
+        _gpib.Write("LEMICFG " & _ScriptNumber & ",HTXFREQ,FREQ," & String.Format(locale.NumberFormat, "{0}", Me(FREQS.HIGHFREQ)) & "MHZ")
 
         _gpib.Write("LEMICFG " & _ScriptNumber & ",NUMPKTS," & String.Format(locale.NumberFormat, _NumberOfPackets))
 
         _gpib.Write("LEMICFG " & _ScriptNumber & ",TOGGLE," & IIf(_Toggle = MITOGGLE.Once, "ONCE", "CONT"))
 
-        _gpib.Write("LEMICFG " & _ScriptNumber & ",F1AVGMIN," & String.Format(locale.NumberFormat, _TestF1AvgLow) & "KHZ")
-        _gpib.Write("LEMICFG " & _ScriptNumber & ",F1AVGMAX," & String.Format(locale.NumberFormat, _TestF1AvgHigh) & "KHZ")
-        _gpib.Write("LEMICFG " & _ScriptNumber & ",F2MAXLIM," & String.Format(locale.NumberFormat, _TestF2Max) & "KHZ")
+        _gpib.Write("LEMICFG " & _ScriptNumber & ",F1AVGMIN," & String.Format(locale.NumberFormat, "{0}", _TestF1AvgLow) & "KHZ")
+        _gpib.Write("LEMICFG " & _ScriptNumber & ",F1AVGMAX," & String.Format(locale.NumberFormat, "{0}", _TestF1AvgHigh) & "KHZ")
+        _gpib.Write("LEMICFG " & _ScriptNumber & ",F2MAXLIM," & String.Format(locale.NumberFormat, "{0}", _TestF2Max) & "KHZ")
 		
-		 _gpib.Write("LEMICFG " & _ScriptNumber & ",F1AVG2MIN," & String.Format(locale.NumberFormat, _TestF1AvgLow2) & "KHZ")
-        _gpib.Write("LEMICFG " & _ScriptNumber & ",F1AVG2MAX," & String.Format(locale.NumberFormat, _TestF1AvgHigh2) & "KHZ")
-        _gpib.Write("LEMICFG " & _ScriptNumber & ",F2MAX2LIM," & String.Format(locale.NumberFormat, _TestF2Max2) & "KHZ")
-        _gpib.Write("LEMICFG " & _ScriptNumber & ",F1F2MAX," & String.Format(locale.NumberFormat, _TestF2F1ratio))
+		 _gpib.Write("LEMICFG " & _ScriptNumber & ",F1AVG2MIN," & String.Format(locale.NumberFormat, "{0}", _TestF1AvgLow2) & "KHZ")
+        _gpib.Write("LEMICFG " & _ScriptNumber & ",F1AVG2MAX," & String.Format(locale.NumberFormat, "{0}", _TestF1AvgHigh2) & "KHZ")
+        _gpib.Write("LEMICFG " & _ScriptNumber & ",F2MAX2LIM," & String.Format(locale.NumberFormat, "{0}", _TestF2Max2) & "KHZ")
+        _gpib.Write("LEMICFG " & _ScriptNumber & ",F1F2MAX," & String.Format(locale.NumberFormat, "{0}", _TestF2F1ratio))
 
         'Both the Selection of Script and the Script Toggle need to be done.
         _gpib.Write("SCPTCFG " & _ScriptNumber & ",LEMI," & IIf(_Selected, "ON", "OFF"))
