@@ -274,6 +274,7 @@ Public Class LEMIResult
         If BLR_New_Results Then
             rtb.SLTxt(": ---.- kHz")
         Else
+            rtb.SLTxt(": ")
             If F1Avg = 0 Then
                 rtb.SLTxt("---.- kHz")
             Else
@@ -288,12 +289,12 @@ Public Class LEMIResult
         rtb.AddTxt("avg", -3)
         rtb.SLTxt(" <=")
         rtb.SLTxt(" " & LimitHighF1Avg & " kHz" & vbCrLf)
-        ' The value is rounded to 0.1 kHz before comparing, and both bounds are exclusive. 250049
-        ' Hz gives 250.0 kHz and passes limits of 225 and 275, while a rounded value equal to
-        ' either limit reports Failed.
+        ' The value is rounded to 0.1 kHz before comparing, and both bounds are inclusive. 250049
+        ' Hz gives 250.0 kHz and passes limits of 225 and 275, and a rounded value equal to
+        ' either limit reports Passed.
         If F1Avg > 0 And BLR_New_Results = False Then
             Dim dbF1Avg As Double = Math.Round(F1Avg / 1000.0, 1)
-            If LimitLowF1Avg < dbF1Avg And dbF1Avg < LimitHighF1Avg Then
+            If LimitLowF1Avg <= dbF1Avg And dbF1Avg <= LimitHighF1Avg Then
                 rtb.AddTxt("")
                 rtb.AddSymbol(68)  'delta
                 rtb.SLTxt("f1")
@@ -342,11 +343,11 @@ Public Class LEMIResult
             rtb.AddSymbol(68)  'delta
             rtb.SLTxt("f2")
             rtb.AddTxt("max", -3)
-            ' The fraction is rounded to one decimal before scaling, so the rate moves in 10 %
-            ' steps: 7 failed of 100 gives 0.93, then 0.9, then 90. The division is done in
-            ' Double, so a zero count yields NaN or Infinity here instead of throwing. The value
-            ' is only printed or judged when the count is above zero.
-            F2MaxPercentage = Math.Round(1 - (F2MaxFailed / F2MaxCount), 1) * 100
+            ' The rate is scaled to a percentage and then rounded to one decimal: 7 failed of
+            ' 100 gives 93. The division is done in Double, so a zero count yields NaN or
+            ' Infinity here instead of throwing. The value is only printed or judged when the
+            ' count is above zero.
+            F2MaxPercentage = Math.Round((1 - (F2MaxFailed / F2MaxCount)) * 100, 1)
             rtb.SLTxt("Pass Rate: ")
             If F2MaxCount = 0 Then
                 rtb.SLTxt("--- %")
@@ -358,9 +359,8 @@ Public Class LEMIResult
             rtb.SLTxt(" " & LimitF2Max & " kHz" & vbCrLf)
 
         If F2MaxCount > 0 Then
-            ' Strictly greater than the limit. With LimitF2maxPercentage at 0.9, a reported 90 %
-            ' fails, so given the 10 % steps only 100 % passes.
-            If F2MaxPercentage > LimitF2maxPercentage * 100 Then
+            ' At least the limit. With LimitF2maxPercentage at 0.9, a reported 90 % passes.
+            If F2MaxPercentage >= LimitF2maxPercentage * 100 Then
                 rtb.AddTxt("")
                 rtb.AddSymbol(68)  'delta
                 rtb.SLTxt("f2")
@@ -433,9 +433,9 @@ Public Class LEMIResult
             rtb.SLTxt(" <=")
             rtb.SLTxt(" " & LimitHighF1Avg & " kHz" & vbCrLf)
 
-        ' Same 10 % rounding as the F2 rate. It is shown against the same percentage and kHz
+        ' Scaled and rounded as the F2 rate. It is shown against the same percentage and kHz
         ' limits as the classic F2 max, and no verdict line is written for this rate.
-        F1MaxPercentage = Math.Round(1 - (F1MaxFailed / F1MaxCount), 1) * 100
+        F1MaxPercentage = Math.Round((1 - (F1MaxFailed / F1MaxCount)) * 100, 1)
         rtb.SLTxt("Pass Rate: ")
         If F1MaxCount = 0 Then
             rtb.SLTxt("--- %")
@@ -446,11 +446,11 @@ Public Class LEMIResult
         rtb.SLTxt(".  Limit: " & LimitF2maxPercentage * 100 & "% =>", New System.Drawing.Font("Tahoma", 8, System.Drawing.FontStyle.Regular), System.Drawing.Color.Black)
         rtb.SLTxt(" " & LimitF2Max & " kHz" & vbCrLf)
 
-        ' Long-range counterpart of the classic F1 average verdict, with the same exclusive
+        ' Long-range counterpart of the classic F1 average verdict, with the same inclusive
         ' bounds. It is only reached when the last parse was a long-range short form.
         If F1Avg > 0 And BLR_New_Results = True Then
             Dim dbF1Avg As Double = Math.Round(F1Avg / 1000.0, 1)
-            If LimitLowF1Avg < dbF1Avg And dbF1Avg < LimitHighF1Avg Then
+            If LimitLowF1Avg <= dbF1Avg And dbF1Avg <= LimitHighF1Avg Then
                 rtb.AddTxt("")
                 rtb.AddSymbol(68)  'delta
                 rtb.SLTxt("f1")
@@ -485,9 +485,8 @@ Public Class LEMIResult
         If BLR_New_Results Then
             ' IIf evaluates both arms, so the pass-rate division runs even for an invalid result.
             ' It is done in Double and gives NaN or Infinity on a zero count instead of throwing.
-            ' Unlike the rich-text report, the rate is not rounded to 10 % steps and shows two
-            ' decimals. Rows: name, F1 avg, F1 max, lowest F1 max, F1 max pass rate, failed,
-            ' tested, verdict.
+            ' Unlike the rich-text report, the rate shows two decimals. Rows: name, F1 avg,
+            ' F1 max, lowest F1 max, F1 max pass rate, failed, tested, verdict.
             Return "<table border='0' width='100%'><tr><td><font size='2'><b><u>" & _
                                freqname & "</u></b></font></td></tr>" & "<tr><td><font size='2'>" & _
                                IIf(_valid = False, "---.-", Format(_F1Avg / 1000.0, "##0.0")) & " kHz</font></td></tr>" & _
