@@ -183,41 +183,27 @@ Public Class LEMIResults
             Dim Script() As String = ScriptQuery.Split(" ")
             ScriptNumber = Script(1).Trim
             ScriptLE = _gpib.Query("LEMICFG? " & ScriptNumber & ", LEPKTTYPE,2LE")
-            If ScriptLE.Contains("TRUE") Then
-                symbol = "<table border='0' width='100%'><tr><td><font size='2'><u>Limits</u></font></td></tr>" & _
-                    "<tr><td><font size='2'>" & limits.f1avgMin2 & " kHz &le; F1avg &le; " & limits.f1avgMax2 & " kHz</font></td></tr>" & _
-                    "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
-                    "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
-                    "<tr><td><font size='2'>&ge; " & limits.f2max2 & " kHz</font></td></tr>" & _
-                    "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
-                    "<tr><td><font size='2'>&ge; " & limits.f2f1ratio & "</font></td></tr>" & _
-                    "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
-                    "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
-                    "<tr><td><font size='2'>&nbsp;</font></td></tr></table>"
-
-            Else
-                If LEMIResult.BLR_New_Results Then
-                    symbol = "<table border='0' width='100%'><tr><td><font size='2'><u>Limits</u></font></td></tr>" & _
-                        "<tr><td><font size='2'>" & limits.f1avgMin & " kHz &le; F1avg &le; " & limits.f1avgMax & " kHz</font></td></tr>" & _
-                        "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
-                        "<tr><td><font size='2'>&ge; " & limits.f2max & " kHz</font></td></tr>" & _
-                        "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
-                        "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
-                        "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
-                        "<tr><td><font size='2'>&nbsp;</font></td></tr></table>"
-                Else
-                    symbol = "<table border='0' width='100%'><tr><td><font size='2'><u>Limits</u></font></td></tr>" & _
-                        "<tr><td><font size='2'>" & limits.f1avgMin & " kHz &le; F1avg &le; " & limits.f1avgMax & " kHz</font></td></tr>" & _
-                        "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
-                        "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
-                        "<tr><td><font size='2'>&ge; " & limits.f2max & " kHz</font></td></tr>" & _
-                        "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
-                        "<tr><td><font size='2'>&ge; " & limits.f2f1ratio & "</font></td></tr>" & _
-                        "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
-                        "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
-                        "<tr><td><font size='2'>&nbsp;</font></td></tr></table>"
-                End If
-            End If
+        End If
+        If ScriptLE.Contains("TRUE") Then
+            symbol = "<table border='0' width='100%'><tr><td><font size='2'><u>Limits</u></font></td></tr>" & _
+                "<tr><td><font size='2'>" & limits.f1avgMin2 & " kHz &le; F1avg &le; " & limits.f1avgMax2 & " kHz</font></td></tr>" & _
+                "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
+                "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
+                "<tr><td><font size='2'>&ge; " & limits.f2max2 & " kHz</font></td></tr>" & _
+                "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
+                "<tr><td><font size='2'>&ge; " & limits.f2f1ratio & "</font></td></tr>" & _
+                "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
+                "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
+                "<tr><td><font size='2'>&nbsp;</font></td></tr></table>"
+        ElseIf LEMIResult.BLR_New_Results Then
+            symbol = "<table border='0' width='100%'><tr><td><font size='2'><u>Limits</u></font></td></tr>" & _
+                "<tr><td><font size='2'>" & limits.f1avgMin & " kHz &le; F1avg &le; " & limits.f1avgMax & " kHz</font></td></tr>" & _
+                "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
+                "<tr><td><font size='2'>&ge; " & limits.f2max & " kHz</font></td></tr>" & _
+                "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
+                "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
+                "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
+                "<tr><td><font size='2'>&nbsp;</font></td></tr></table>"
         Else
             symbol = "<table border='0' width='100%'><tr><td><font size='2'><u>Limits</u></font></td></tr>" & _
                 "<tr><td><font size='2'>" & limits.f1avgMin & " kHz &le; F1avg &le; " & limits.f1avgMax & " kHz</font></td></tr>" & _
