@@ -82,7 +82,7 @@ Public Class LEPRIConfig
         _gpib.Write("OPMD SCRIPT")
 
 
-        _gpib.Write("LEPRICFG " & _ScriptNumber & ",TXPWR," & String.Format(locale.NumberFormat, _TxPower))
+        _gpib.Write("LEPRICFG " & _ScriptNumber & ",TXPWR," & String.Format(locale.NumberFormat, "{0}", _TxPower))
         ' For scripts 1 and 2 only TX power is written; the other settings, the SCPTCFG state and
         ' the *OPC? wait are all skipped.
         If _ScriptNumber < 3 Then Exit Sub
@@ -95,8 +95,8 @@ Public Class LEPRIConfig
         ElseIf _PacketNumberMode = PacketNumberMode.Random Then
             _gpib.Write("LEPRICFG " & _ScriptNumber & ",PKTNUMMODE,RANDOM")
         End If
-        _gpib.Write("LEPRICFG " & _ScriptNumber & ",LOWPERLIM," & String.Format(locale.NumberFormat, _TestLowerFER))
-        _gpib.Write("LEPRICFG " & _ScriptNumber & ",HIGHPERLIM," & String.Format(locale.NumberFormat, _TestUpperFER))
+        _gpib.Write("LEPRICFG " & _ScriptNumber & ",LOWPERLIM," & String.Format(locale.NumberFormat, "{0}", _TestLowerFER))
+        _gpib.Write("LEPRICFG " & _ScriptNumber & ",HIGHPERLIM," & String.Format(locale.NumberFormat, "{0}", _TestUpperFER))
 
 
         _gpib.Write("SCPTCFG " & _ScriptNumber & ",LEPRI," & IIf(_Selected, "ON", "OFF"))
@@ -223,7 +223,7 @@ Public Class LEPRIResults
 
         ' Only the four LEPRI result tags are accepted; any other tag makes the method return
         ' False.
-        If (frms.Length >= 4 And frms(0) = "LEPRI0") Or (frms(0) = "LEPRI2M0") Or (frms(0) = "LEPRILR20") Or (frms(0) = "LEPRILR80") Then
+        If frms.Length >= 4 AndAlso ((frms(0) = "LEPRI0") Or (frms(0) = "LEPRI2M0") Or (frms(0) = "LEPRILR20") Or (frms(0) = "LEPRILR80")) Then
             ' The instrument's validity flag is stored as reported, and parsing continues even
             ' when it is FALSE.
             _Valid = CBool(IIf(frms(1) = "TRUE", True, False))
@@ -260,10 +260,10 @@ Public Class LEPRIResults
     Public Function HTMLReport(ByVal idx As Integer) As String
         Dim tmp As String
         tmp = "<table border='0' width='100%'><tr><td><font size='2'><b><u>Cycle " & idx + 1 & "</u></b></font></td></tr>"
-        tmp &= "<tr><td><font size='2'>" & IIf(Not _Valid, "---.--", Me(idx).FER.ToString("0.00")) & " %</font></td></tr>"
-        tmp &= "<tr><td><font size='2'>" & IIf(Not _Valid, "---.--", Me(idx).Received.ToString("0")) & "</font></td></tr>"
-        tmp &= "<tr><td><font size='2'>" & IIf(Not _Valid, "---.--", Me(idx).Transmitted.ToString("0")) & "</font></td></tr>"
-        tmp &= "<tr><td><font size='2'>" & IIf(Not _Valid, "N/A", IIf(Me(idx).Passed, "Passed", "Failed")) & "</font></td></tr>"
+        tmp &= "<tr><td><font size='2'>" & If(Not _Valid, "---.--", Me(idx).FER.ToString("0.00")) & " %</font></td></tr>"
+        tmp &= "<tr><td><font size='2'>" & If(Not _Valid, "---.--", Me(idx).Received.ToString("0")) & "</font></td></tr>"
+        tmp &= "<tr><td><font size='2'>" & If(Not _Valid, "---.--", Me(idx).Transmitted.ToString("0")) & "</font></td></tr>"
+        tmp &= "<tr><td><font size='2'>" & If(Not _Valid, "N/A", If(Me(idx).Passed, "Passed", "Failed")) & "</font></td></tr>"
         tmp &= "</table>"
         Return tmp
     End Function
