@@ -122,8 +122,8 @@ Public Class LEPSConfig
         _gpib.Write("LEPSCFG " & _ScriptNumber & ",MTXFREQ,FREQ," & String.Format(locale.NumberFormat, Me(FREQS.MEDFREQ)) & "MHZ")
         _gpib.Write("LEPSCFG " & _ScriptNumber & ",HTXFREQ,FREQ," & String.Format(locale.NumberFormat, Me(FREQS.HIGHFREQ)) & "MHZ")
         _gpib.Write("LEPSCFG " & _ScriptNumber & ",NUMPKTS," & String.Format(locale.NumberFormat, _NumberOfPackets))
-        _gpib.Write("LEPSCFG " & _ScriptNumber & ",REFPWRLIM," & String.Format(locale.NumberFormat, _TestRef))
-        _gpib.Write("LEPSCFG " & _ScriptNumber & ",SLOTPWRLIM," & String.Format(locale.NumberFormat, _TestSlot))
+        _gpib.Write("LEPSCFG " & _ScriptNumber & ",REFPWRLIM," & String.Format(locale.NumberFormat, "{0}", _TestRef))
+        _gpib.Write("LEPSCFG " & _ScriptNumber & ",SLOTPWRLIM," & String.Format(locale.NumberFormat, "{0}", _TestSlot))
 
         _gpib.Write("SCPTCFG " & _ScriptNumber & ",LEPS," & IIf(_Selected, "ON", "OFF"))
 
