@@ -132,7 +132,7 @@ Public Class LEPSResult
 
         report = "<table border='0' width='100%'><tr>" & _
         "<td><font size='2'><b><u>" & freqname & "</u></b></font></td></tr>" & _
-        "<tr><td><font size='2'>" & IIf(Not _valid, "-.--", Format(_TxRefPWR, "0.00")) & "<font></td></tr>" & _
+        "<tr><td><font size='2'>" & IIf(Not _valid, "-.--", Format(_TxRefPWR, "0.00")) & "</font></td></tr>" & _
         "<tr><td><font size='2'>" & IIf(Not _valid, "-.--", Format(_MaxSlotPWR, "0.00")) & "</font></td></tr>" & _
         "<tr><td><font size='2'>" & IIf(Not _valid, "-.--", Format(_AVGSlotPWR, "0.00")) & "</font></td></tr>" & _
         "<tr><td><font size='2'>" & _failed & "</font></td></tr>" & _
