@@ -217,9 +217,9 @@ Public Class LEPSResults
 
         Dim limitsHtml As String = "<table border='0' width='100%'>" & _
         "<tr><td><font size='2'><b><u>Limits</u></b></font></td></tr>" & _
-        "<tr><td><font size='2'>&le; " & limits.PS_Power_Ref & "<tr><td><font size='2'>" & _
-        "&ge; " & limits.PS_Power_Slot & "<tr><td><font size='2'>" & _
-        "&ge; " & limits.PS_Power_Slot & "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
+        "<tr><td><font size='2'>&le; " & limits.PS_Power_Ref & "</font></td></tr><tr><td><font size='2'>" & _
+        "&ge; " & limits.PS_Power_Slot & "</font></td></tr><tr><td><font size='2'>" & _
+        "&ge; " & limits.PS_Power_Slot & "</font></td></tr><tr><td><font size='2'>&nbsp;</font></td></tr>" & _
         "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
         "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
         "</table>"
