@@ -315,6 +315,8 @@ Public Class Script
         If CheckScriptRunning() Then
             ' script has started running correctly
             Info("Test run started...")
+            ' reset abort
+            _abort = False
             Dim thrRunner As New System.Threading.Thread(AddressOf WaitForScriptEnd)
             thrRunner.Start()
             ' True only means the run started. The outcome arrives later through ScriptFinished or
@@ -345,8 +347,6 @@ Public Class Script
     ''' </summary>
     Private Sub WaitForScriptEnd()
         Dim result As String, script_ready As Boolean, iResult As Integer
-        ' reset abort
-        _abort = False
         ' change the gpib timeout temp.  Script should end before the timeout
         Dim timeout_routine As Integer = _gpib.Timeout
         ' Each *INS? poll may take up to 20 s. The earlier timeout is restored once the loop ends.
@@ -408,7 +408,7 @@ Public Class Script
             End If
         Loop Until thresponse Or sw.Elapsed.Seconds > 5
         ' return the correct value
-        If sw.Elapsed.Seconds > 5 Then
+        If Not thresponse Then
             ' False is no error but no start script found
             Return False
         Else
