@@ -59,12 +59,12 @@ Public Class PathOffset
         Dim Resp As String
         Resp = _gpib.Query("FIXEDOFF? " & _ScriptNumber)
         ' Each reply is comma-separated, and the value is taken from its second field.
-        _FixedOffset = Double.Parse(Resp.Split(","c)(1))
+        _FixedOffset = Double.Parse(Resp.Split(","c)(1), System.Globalization.CultureInfo.InvariantCulture)
 
 
         Resp = _gpib.Query("PATHOFF? " & _ScriptNumber)
         ' If the reply names a mode not listed here, _Mode keeps its previous value.
-        Select Case Resp.Split(","c)(1)
+        Select Case Resp.Split(","c)(1).Trim()
 
             Case "OFF"
                 _Mode = PathOffsetModes.OFF
@@ -83,7 +83,7 @@ Public Class PathOffset
     End Sub
     Public Sub Save()
 
-        _gpib.Write("FIXEDOFF " & _ScriptNumber & "," & _FixedOffset)
+        _gpib.Write("FIXEDOFF " & _ScriptNumber & "," & _FixedOffset.ToString(System.Globalization.CultureInfo.InvariantCulture))
         _gpib.Write("PATHTBL " & _ScriptNumber & "," & _TableNumber)
 
         ' The mode is written after the offset and table values it selects between.
