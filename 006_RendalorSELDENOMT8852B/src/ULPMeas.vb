@@ -439,7 +439,7 @@ leoprtb = Me.UOPResults.Result(TestCaseFreqConfig.FREQS.SUMMARY).RTReport(RTC, 3
 
         If str1.Contains("60") Or str1.Contains("35") Then
             Dim str5 As String
-            str5 = _gpib.Query("LEMICFG? 3,LEPKTTYPE,2LE")
+            str5 = _gpib.Query("LEMICFG? " & slot & ",LEPKTTYPE,2LE")
             ' The 2LE limits are exactly twice the default ones: 450/550 against 225/275, and
             ' 370 against 185. The 0.8 and 0.999 values are the same in both.
             If str5.Contains("TRUE") Then
