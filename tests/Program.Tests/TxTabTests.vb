@@ -78,6 +78,12 @@ Public Class TxTabTests
         Assert.True(SyncOffset > 0)
         Assert.False(CRCHasFailed)
         Assert.Equal("MT8852B Connected", main.lblStatus.Text)
+        ' Enter applies a typed period with 0.1 ms added, once however often it is pressed.
+        main.txtCapturePeriod.Text = "2"
+        For press As Integer = 1 To 2
+            main.txtCapturePeriod_Enter(main.txtCapturePeriod, New KeyPressEventArgs(ControlChars.Cr))
+        Next
+        Assert.Equal("2.1", main.txtCapturePeriod.Text)
     End Sub
 
     <Fact>

@@ -51,6 +51,20 @@ Public Class MT8852BRulesTests
     End Sub
 
     <Fact>
+    Public Sub ModulationReportJudgesTheAverageAndPassRateByTheLimitsItPrints()
+        Dim r As New LEMIResult
+        Dim box As New RichTextBox
+        Dim rt As New RichTextCreator
+        rt.RTBox = box
+        ' F1avg sits on the low limit; 6 of 100 F2max samples fail.
+        r.SetResult("LEMI0,TRUE,260000,225000,220000,210000,0.88,6,100,0,10,PASS,0")
+        r.RTReport(rt, 225, 275, 0.8, 0.9, 185)
+        Assert.Contains("Pass Rate: 94 %", box.Text)
+        Assert.Contains("avg Result: Passed", box.Text)
+        Assert.Contains("max Result: Passed", box.Text)
+    End Sub
+
+    <Fact>
     Public Sub PowerStabilityLineParsesPlainAndCellLayouts()
         Dim r As New LEPSResult
         Assert.True(r.SetResult("LEPSBLECTE1US0,TRUE,0.5,0.2,0.1,0,10,PASS"))
@@ -84,6 +98,7 @@ Public Class MT8852BRulesTests
         Assert.False(r.SetResult("LEPRI0,TRUE,FIXED,3,52.1,700,1500,PASS,60.0,600,1500,PASS,55.0,675,1500,PASS"))
         Assert.False(r.AnyValid)
         Assert.False(r.SetResult("LEPRX0,TRUE,RANDOM,1,52.1,700,1500,PASS,PASS"))
+        Assert.False(r.SetResult("LEPRI2M0,TRUE"))
     End Sub
 
     <Fact>
