@@ -65,15 +65,15 @@ Partial Public Class frmMain
         Spacing_uSec = Spacing.Text
         NFrames = Num_Frames.Text
         RxPldLen = rx_payload_length.Text
-        ' RFDelay holds the power level minus the offset, and it is the value sent to the
+        ' RFLevel holds the power level minus the offset, and it is the value sent to the
         ' instrument.
-        Dim RFDelay As Double = Double.Parse(PowerLevel.Text) - Double.Parse(RxTestOffsetTextBox.Text)
+        Dim RFLevel As Double = Double.Parse(PowerLevel.Text) - Double.Parse(RxTestOffsetTextBox.Text)
 
         ' Only a positive result is clamped to 0. Negative values pass unchanged.
-        If RFDelay > 0 Then
+        If RFLevel > 0 Then
             MessageBox.Show("Tx power level is greater than 0 dBm with the offset." & Environment.NewLine & _
             "The Tx power level will be set to 0 dBm.", "Tx Power Level Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            RFDelay = 0.0
+            RFLevel = 0.0
         End If
 
         ' Continuous mode sends a frame count of 0 and skips the duration check.
@@ -120,7 +120,7 @@ Partial Public Class frmMain
                                        Spacing_uSec & "," & _
                                        ChBurst & "," & _
                                        NFrames & "," & _
-                                       CStr(RFDelay) & "," & _
+                                       CStr(RFLevel) & "," & _
                                        IIf(dirtyCheckBox.Checked, "ON", "OFF") & "," & _
                                        IIf(AlternateCRCCheckBox.Checked, "ON", "OFF") & "," & _
                                        RxPldLen & "," & _
@@ -134,7 +134,7 @@ Partial Public Class frmMain
                                        Spacing_uSec & "," & _
                                        ChBurst & "," & _
                                        NFrames & "," & _
-                                       CStr(RFDelay) & "," & _
+                                       CStr(RFLevel) & "," & _
                                        IIf(dirtyCheckBox.Checked, "ON", "OFF") & "," & _
                                        IIf(AlternateCRCCheckBox.Checked, "ON", "OFF") & "," & _
                                        RxPldLen & "," & _
@@ -149,7 +149,7 @@ Partial Public Class frmMain
                                        Spacing_uSec & "," & _
                                        ChBurst & "," & _
                                        NFrames & "," & _
-                                       CStr(RFDelay) & "," & _
+                                       CStr(RFLevel) & "," & _
                                        IIf(dirtyCheckBox.Checked, "ON", "OFF") & "," & _
                                        IIf(AlternateCRCCheckBox.Checked, "ON", "OFF") & "," & _
                                        RxPldLen & "," & _
@@ -163,7 +163,7 @@ Partial Public Class frmMain
                                        Spacing_uSec & "," & _
                                        ChBurst & "," & _
                                        NFrames & "," & _
-                                       CStr(RFDelay) & "," & _
+                                       CStr(RFLevel) & "," & _
                                        IIf(dirtyCheckBox.Checked, "ON", "OFF") & "," & _
                                        IIf(AlternateCRCCheckBox.Checked, "ON", "OFF") & "," & _
                                        RxPldLen & "," & _
@@ -178,7 +178,7 @@ Partial Public Class frmMain
                                        Spacing_uSec & "," & _
                                        ChBurst & "," & _
                                        NFrames & "," & _
-                                       CStr(RFDelay) & "," & _
+                                       CStr(RFLevel) & "," & _
                                        IIf(dirtyCheckBox.Checked, "ON", "OFF") & "," & _
                                        IIf(AlternateCRCCheckBox.Checked, "ON", "OFF") & "," & _
                                        RxPldLen & "," & _
@@ -196,7 +196,7 @@ Partial Public Class frmMain
                                        Spacing_uSec & "," & _
                                        ChBurst & "," & _
                                        NFrames & "," & _
-                                       CStr(RFDelay) & "," & _
+                                       CStr(RFLevel) & "," & _
                                        IIf(dirtyCheckBox.Checked, "ON", "OFF") & "," & _
                                        IIf(AlternateCRCCheckBox.Checked, "ON", "OFF") & "," & _
                                        RxPldLen & "," & _
@@ -217,7 +217,7 @@ Partial Public Class frmMain
                                        Spacing_uSec & "," & _
                                        ChBurst & "," & _
                                        NFrames & "," & _
-                                       CStr(RFDelay) & "," & _
+                                       CStr(RFLevel) & "," & _
                                        IIf(dirtyCheckBox.Checked, "ON", "OFF") & "," & _
                                        IIf(AlternateCRCCheckBox.Checked, "ON", "OFF") & _
                                        ",START")
@@ -229,7 +229,7 @@ Partial Public Class frmMain
                                        Spacing_uSec & "," & _
                                        ChBurst & "," & _
                                        NFrames & "," & _
-                                       CStr(RFDelay) & "," & _
+                                       CStr(RFLevel) & "," & _
                                        IIf(dirtyCheckBox.Checked, "ON", "OFF") & "," & _
                                        IIf(AlternateCRCCheckBox.Checked, "ON", "OFF") & "," & _
                                        "37" & "," & _
@@ -244,7 +244,7 @@ Partial Public Class frmMain
                                        Spacing_uSec & "," & _
                                        ChBurst & "," & _
                                        NFrames & "," & _
-                                       CStr(RFDelay) & "," & _
+                                       CStr(RFLevel) & "," & _
                                        IIf(dirtyCheckBox.Checked, "ON", "OFF") & "," & _
                                        IIf(AlternateCRCCheckBox.Checked, "ON", "OFF") & "," & _
                                        "37" & "," & _
@@ -258,7 +258,7 @@ Partial Public Class frmMain
                                        Spacing_uSec & "," & _
                                        ChBurst & "," & _
                                        NFrames & "," & _
-                                       CStr(RFDelay) & "," & _
+                                       CStr(RFLevel) & "," & _
                                        IIf(dirtyCheckBox.Checked, "ON", "OFF") & "," & _
                                        IIf(AlternateCRCCheckBox.Checked, "ON", "OFF") & "," & _
                                        "37" & "," & _
@@ -273,7 +273,7 @@ Partial Public Class frmMain
                                        Spacing_uSec & "," & _
                                        ChBurst & "," & _
                                        NFrames & "," & _
-                                       CStr(RFDelay) & "," & _
+                                       CStr(RFLevel) & "," & _
                                        IIf(dirtyCheckBox.Checked, "ON", "OFF") & "," & _
                                        IIf(AlternateCRCCheckBox.Checked, "ON", "OFF") & "," & _
                                        RxPldLen & "," & _
@@ -291,7 +291,7 @@ Partial Public Class frmMain
                                        Spacing_uSec & "," & _
                                        ChBurst & "," & _
                                        NFrames & "," & _
-                                       CStr(RFDelay) & "," & _
+                                       CStr(RFLevel) & "," & _
                                        IIf(dirtyCheckBox.Checked, "ON", "OFF") & "," & _
                                        IIf(AlternateCRCCheckBox.Checked, "ON", "OFF") & "," & _
                                        RxPldLen & "," & _
@@ -323,7 +323,7 @@ Partial Public Class frmMain
                 ' the instrument. For example, 10000 ms at 625 µs spacing shows 16000 packets.
                 packets = CLng(tmr.ElapsedMilliseconds * 1000 / CDbl(Long.Parse(Spacing_uSec)))
                 lblRxTestInfo.Text = "Transmitting Bluetooth low energy packets continuously" & vbCrLf & _
-                                    "at " & RFDelay.ToString & " dBm" & vbCrLf + vbCrLf + _
+                                    "at " & RFLevel.ToString & " dBm" & vbCrLf + vbCrLf + _
                                     packets.ToString & " packets transmitted in " & Format(Fix(tmr.Elapsed.TotalMinutes), "##0") & " minute(s), " & Format(tmr.Elapsed.Seconds, "#0").PadLeft(2, CChar(" ")) & " seconds."
                 ' DoEvents keeps the form responsive and lets the Stop click through. Sleep limits
                 ' updates to about ten per second.
@@ -344,7 +344,7 @@ Partial Public Class frmMain
                 ' warning.
                 TestTime = New TimeSpan(0, 0, 0, 0, timeout - tmr.ElapsedMilliseconds)
                 lblRxTestInfo.Text = "Transmitting " & FormatNumber(NFrames, 0) & " packets from MT8852B" & vbCrLf & _
-                                    "at " & RFDelay.ToString & " dBm" & vbCrLf + vbCrLf + _
+                                    "at " & RFLevel.ToString & " dBm" & vbCrLf + vbCrLf + _
                                     "Completing in" & _
                                     IIf(TestTime.Hours > 0, " " & TestTime.Hours & " hour,", "") & _
                                     IIf(TestTime.Minutes > 1, " " & TestTime.Minutes & " minutes and", _
@@ -369,7 +369,7 @@ Partial Public Class frmMain
                                       Spacing_uSec & "," & _
                                       ChBurst & "," & _
                                       NFrames & "," & _
-                                      RFDelay.ToString & "," & _
+                                      RFLevel.ToString & "," & _
                                       "OFF" & "," & _
                                       "OFF" & _
                                       ",STOP")

@@ -264,7 +264,7 @@ Partial Public Class frmMain
         CTE_Slot2_CheckBox.Checked = True
     End Sub
 
-    Private Sub PAD_Mode_ComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PAD_Mode_ComboBox.SelectionChangeCommitted
+    Private Sub PAD_Mode_ComboBox_SelectionChangeCommitted(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PAD_Mode_ComboBox.SelectionChangeCommitted
         If PAD_Mode_ComboBox.Text = "OFF" Then
             If Double.Parse(startpwr.Text) < -90 Then
                 startpwr.Text = -90

@@ -123,7 +123,7 @@ Partial Public Class frmMain
         e.KeyChar = HexOnly(e.KeyChar)
     End Sub
 
-    Private Sub ToolStripMenuItem4_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuLoadCapData.Click
+    Private Sub menuLoadCapData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuLoadCapData.Click
         Dim VersionString As String
         Dim DataArray() As String
         Dim fr As IO.StreamReader
@@ -201,7 +201,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub ToolStripMenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuSaveCapData.Click
+    Private Sub menuSaveCapData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuSaveCapData.Click
         Dim fw As IO.StreamWriter
         Dim i As Long
 

@@ -179,7 +179,7 @@ Public Class frmMIConfig
         End If
     End Sub
 
-    Private Sub Textbox7_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles f2max_2M.Validating
+    Private Sub f2max_2M_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles f2max_2M.Validating
         Dim value As Single
         If Single.TryParse(f2max_2M.Text, value) Then
             If value < -600 Or value > 600 Then

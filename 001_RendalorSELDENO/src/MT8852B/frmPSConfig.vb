@@ -45,7 +45,7 @@ Public Class frmPSConfig
     ''' Parsed as Single, so a fractional count such as 2.5 passes here; CLng in OK_Button_Click
     ''' then rounds it to 2.
     ''' </summary>
-    Private Sub Textbox1_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles PS_NoOfPackets.Validating
+    Private Sub PS_NoOfPackets_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles PS_NoOfPackets.Validating
         Dim ft As Single
         If Single.TryParse(PS_NoOfPackets.Text, ft) Then
             ' Cancelling keeps focus in the box until the entry is in range, inclusive of 1 and
@@ -61,7 +61,7 @@ Public Class frmPSConfig
         End If
     End Sub
 
-    Private Sub Textbox2_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles PSLow.Validating
+    Private Sub PSLow_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles PSLow.Validating
         Dim ft As Single
         If Single.TryParse(PSLow.Text, ft) Then
             ' Inclusive bounds: 2402 and 2480 both pass.
@@ -76,7 +76,7 @@ Public Class frmPSConfig
         End If
     End Sub
 
-    Private Sub Textbox3_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles PSMed.Validating
+    Private Sub PSMed_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles PSMed.Validating
         Dim ft As Single
         If Single.TryParse(PSMed.Text, ft) Then
             If ft < 2402 Or ft > 2480 Then
@@ -90,7 +90,7 @@ Public Class frmPSConfig
         End If
     End Sub
 
-    Private Sub Textbox4_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles PSHigh.Validating
+    Private Sub PSHigh_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles PSHigh.Validating
         Dim ft As Single
         If Single.TryParse(PSHigh.Text, ft) Then
             If ft < 2402 Or ft > 2480 Then
