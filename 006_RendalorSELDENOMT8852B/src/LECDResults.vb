@@ -95,15 +95,12 @@ Public Class LECDResults
     Public Function GetResults(ByVal freq As TestCaseFreqConfig.FREQS) As Boolean
         Dim respChunk As String = Nothing
         Dim result As LECDResult = Nothing
-        'Patch for CR1724
         Dim SCPT As String = _gpib.Query("SCPTSEL?")
         ' The SCPTSEL? reply must contain a space with the port after it. A reply with no
         ' space leaves no second element, and indexing Power(1) throws.
         Dim Power() As String = SCPT.Split(" ")
         Dim cPort As String = Power(1).Trim
-        'End of Patch Part1
         _OptionList = _gpib.Query("OPTSTATUS?")
-        'Patch for CR1789, Start of patch
         Dim VersionNumber As String
         Dim identifier() As String
         ' The *IDN? reply must have at least four comma-separated fields. The fourth one is
@@ -144,7 +141,6 @@ Public Class LECDResults
             _ShowInitialDrift = True
         End If
 
-        'Patch for CR1789, End of Patch
         Dim BLECTE As String = ""
         Dim _2leCTE As String = ""
         ' Contains matches the option number anywhere in the OPTSTATUS? reply, not just as a
@@ -416,11 +412,9 @@ Public Class LECDResults
     ''' same as in GetResults, so both methods have to decide initial drift the same way.
     ''' </summary>
     Private Function LimitsTxt(ByVal limits As LELimits) As String
-        'Patch for CR1724 Part1
         Dim SCPT As String = _gpib.Query("SCPTSEL?")
         Dim Power() As String = SCPT.Split(" ")
         Dim cPort As String = Power(1).Trim
-        'End of Patch part 1
         Dim OptionList1 As String = _gpib.Query("OPTSTATUS?")
         Dim CE2lePacket As String = ""
         Dim CELR8Packet As String = ""
@@ -429,7 +423,6 @@ Public Class LECDResults
 
         Dim ShowInitialDrift1 As Boolean = False
 
-        'Patch for CR1784
         Dim VersionNumber1 As String
         Dim identifier1() As String
         Dim version1 As String = _gpib.Query("*IDN?").Trim
@@ -461,7 +454,6 @@ Public Class LECDResults
             ShowInitialDrift1 = True
         End If
 
-        'Patch for CR1784
 
         If OptionList1.Contains("60") Or OptionList1.Contains("35") Then
             CE2lePacket = _gpib.Query("LEICDCFG? " & cPort & ", LEPKTTYPE,2LE")
