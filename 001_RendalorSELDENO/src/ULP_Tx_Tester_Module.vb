@@ -1499,7 +1499,7 @@ Partial Module ULP_Tx_Tester_Module
         Try
             If MT8852B_Tester IsNot Nothing Then MT8852B_Tester.System.SaveCfgToFile()
         Catch ex As visa32cs.Visa32Exception
-            If ex.ErrorCode <> &HBFFF0015UI Then
+            If ex.ErrorCode <> visa32cs.Visa32StatusCode.ErrorTimeout Then
                 Throw ex
             End If
         End Try
@@ -1514,7 +1514,7 @@ Partial Module ULP_Tx_Tester_Module
                 MT8852B_Tester.System.SaveBaudRate()
                 MT8852B_Tester.System.SaveUSBPort()
             Catch ex As visa32cs.Visa32Exception
-                If ex.ErrorCode <> &HBFFF003EUI And ex.ErrorCode <> &HBFFF0015UI Then
+                If ex.ErrorCode <> visa32cs.Visa32StatusCode.ErrorIo And ex.ErrorCode <> visa32cs.Visa32StatusCode.ErrorTimeout Then
                     Throw ex
                 End If
             End Try

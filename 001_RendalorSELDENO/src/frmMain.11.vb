@@ -169,7 +169,7 @@ Partial Public Class frmMain
             While Not getAck
                 Dim result As String = myVisa.Query("*OPC?").Trim
 
-                If Integer.Parse(result) = CDbl("1") Then
+                If Integer.Parse(result) = 1 Then
                     getAck = True
 
                 Else
@@ -213,7 +213,7 @@ Partial Public Class frmMain
             While Not getAck
                 Dim result1 As String = myVisa.Query("*OPC?").Trim
 
-                If Integer.Parse(result1) = CDbl("1") Then
+                If Integer.Parse(result1) = 1 Then
                     getAck = True
 
                 Else

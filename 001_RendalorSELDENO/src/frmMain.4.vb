@@ -28,12 +28,12 @@ Partial Public Class frmMain
         freq += channel
 
         Try
-            ULP_Tx_Tester_Module.MT8852B_Tester.SendGPIB("SYSCAL CALSETUP,DATA10101010," & CInt(mod_len) & "," & CInt(channel) & ",0.35,OFF,ON,OFF")
+            ULP_Tx_Tester_Module.MT8852B_Tester.SendGPIB("SYSCAL CALSETUP,DATA10101010," & mod_len & "," & channel & ",0.35,OFF,ON,OFF")
 
             If Not ULP_Tx_Tester_Module.MG3700_Instr Is Nothing Then 'N5182 or MG3700
-                ULP_Tx_Tester_Module.MG3700_Instr.mbSession.Write("FREQ " & CInt(freq) & "MHz")
+                ULP_Tx_Tester_Module.MG3700_Instr.mbSession.Write("FREQ " & freq & "MHz")
             ElseIf Not ULP_Tx_Tester_Module.SMIQ_Instr Is Nothing Then
-                ULP_Tx_Tester_Module.SMIQ_Instr.mbSession.Write("FREQ " & CInt(freq) & "MHz")
+                ULP_Tx_Tester_Module.SMIQ_Instr.mbSession.Write("FREQ " & freq & "MHz")
             End If
 
         Catch ex As Exception

@@ -292,9 +292,8 @@ Partial Public Class frmMain
         Try
             MT8852B_Tester.OperationComplete()
         Catch gpibEx As Visa32Exception
-            ' &HBFFF0015 is the VISA timeout code. Any other VISA error is reported once, and the
-            ' function returns False.
-            If gpibEx.ErrorCode = &HBFFF0015UI Then
+            ' Any VISA error other than a timeout is reported once, and the function returns False.
+            If gpibEx.ErrorCode = Visa32StatusCode.ErrorTimeout Then
                 HourGlass("Waiting for HCI " + cmdtxt + " command acknowledge")
                 OpCmpMsg = ""
                 ' Keeps reading until the operation-complete reply "1" arrives. Further timeouts
@@ -303,7 +302,7 @@ Partial Public Class frmMain
                     Try
                         OpCmpMsg = MT8852B_Instr.mbSession.ReadString.Trim
                     Catch gpibEx2 As Visa32Exception
-                        If gpibEx2.ErrorCode = &HBFFF0015UI Then
+                        If gpibEx2.ErrorCode = Visa32StatusCode.ErrorTimeout Then
                         Else
                             ' Shows the message of the exception raised by this read.
                             ' Exit Function returns False because the result was never set.

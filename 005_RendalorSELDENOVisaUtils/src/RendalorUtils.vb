@@ -77,7 +77,7 @@ Public Class Instrument
             Throw ic
         Catch ex As Exception
             If mbSession IsNot Nothing Then
-                CType(mbSession, VisaNS.Session).Dispose()
+                mbSession.Dispose()
                 mbSession = Nothing
             End If
             Throw ex
@@ -121,7 +121,7 @@ Public Class Util
         ' released handles.
         For Each x As Instrument In Instruments
 
-            CType(x.mbSession, VisaNS.Session).Dispose()
+            x.mbSession.Dispose()
             x = Nothing
 
         Next
@@ -142,7 +142,7 @@ Public Class Util
                         ' Add throw, which ends the scan and returns -1.
                         Instruments.Add(myInstrument, myInstrument.Serial)
                     Else
-                        CType(myInstrument.mbSession, VisaNS.Session).Dispose()
+                        myInstrument.mbSession.Dispose()
                     End If
                 End If
             Next
