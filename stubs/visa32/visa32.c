@@ -1,5 +1,5 @@
 /* Stand-in for the native NI-VISA library visa32.dll, which no package registry serves: only the
- * functions that 007 (visa32cs) P/Invokes on the program's paths. GPIB primary address N
+ * functions that visa32cs P/Invokes on the program's paths. GPIB primary address N
  * ("GPIB0::N::INSTR") is TCP port VISA_PORT_BASE + N on VISA_HOST (environment settings; defaults
  * 5000 and 127.0.0.1). A write goes as one line ending in LF; a reply comes back as an IEEE 488.2
  * definite-length block #<n><length><bytes>, which viRead hands on in pieces of the caller's size.

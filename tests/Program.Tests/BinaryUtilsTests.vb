@@ -3,7 +3,7 @@ Imports Rendalor.SELDENO.BinaryUtils
 Imports Xunit
 
 ''' <summary>
-''' 002's bit rules: the LE CRC-24, the PRBS generator and the binary and hex conversions.
+''' The program's bit rules: the LE CRC-24, the PRBS generator and the binary and hex conversions.
 ''' </summary>
 Public Class BinaryUtilsTests
 
