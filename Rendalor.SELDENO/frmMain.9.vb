@@ -281,7 +281,7 @@ Partial Public Class frmMain
         chkMeasTypesAllowed(True)
     End Sub
 
-    Private Sub txtCTELength_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtCTELength.TextChanged
+    Private Sub txtCTELength_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtCTELength.TextChanged
     End Sub
 
     Private Function WaitDUTHCIcmds(ByVal cmdtxt As String) As Boolean
