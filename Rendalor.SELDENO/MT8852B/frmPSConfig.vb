@@ -34,9 +34,7 @@ Public Class frmPSConfig
 
             Me.DialogResult = DialogResult.OK
             Me.Close()
-        Catch ex As System.ArgumentException
-            MessageBox.Show(ex.Message, "Maximum Input Power Configuration Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-        Catch ex As System.InvalidCastException
+        Catch ex As Exception When TypeOf ex Is System.ArgumentException OrElse TypeOf ex Is System.InvalidCastException
             MessageBox.Show(ex.Message, "Maximum Input Power Configuration Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
