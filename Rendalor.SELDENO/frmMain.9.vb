@@ -291,18 +291,19 @@ Partial Public Class frmMain
         Dim OpCmpMsg As String
         Try
             MT8852B_Tester.OperationComplete()
-        Catch gpibEx As Visa32Exception
+        Catch gpibEx As NationalInstruments.VisaNS.VisaException
             ' Any VISA error other than a timeout is reported once, and the function returns False.
-            If gpibEx.ErrorCode = Visa32StatusCode.ErrorTimeout Then
+            If gpibEx.ErrorCode = NationalInstruments.VisaNS.VisaException.ErrorTimeout Then
                 HourGlass("Waiting for HCI " + cmdtxt + " command acknowledge")
                 OpCmpMsg = ""
-                ' Keeps reading until the operation-complete reply "1" arrives. Further timeouts
-                ' are swallowed, so this can wait indefinitely.
+                ' Keeps reading until the operation-complete reply "1" arrives. A second timeout
+                ' ends the wait.
                 Do
                     Try
                         OpCmpMsg = MT8852B_Instr.mbSession.ReadString.Trim
-                    Catch gpibEx2 As Visa32Exception
-                        If gpibEx2.ErrorCode = Visa32StatusCode.ErrorTimeout Then
+                    Catch gpibEx2 As NationalInstruments.VisaNS.VisaException
+                        If gpibEx2.ErrorCode = NationalInstruments.VisaNS.VisaException.ErrorTimeout Then
+                            Exit Do
                         Else
                             ' Shows the message of the exception raised by this read.
                             ' Exit Function returns False because the result was never set.
@@ -315,7 +316,7 @@ Partial Public Class frmMain
                         End If
                     End Try
                 Loop While (OpCmpMsg <> "1")
-                ' A late acknowledge still counts as a failure: it returns False and warns of a
+                ' A late acknowledge, or none, counts as a failure: it returns False and warns of a
                 ' timeout.
                 chkerror = False
                 NormalPointer()
