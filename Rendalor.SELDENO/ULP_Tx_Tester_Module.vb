@@ -1116,11 +1116,11 @@ Partial Module ULP_Tx_Tester_Module
         Next
 
         ' Zero-stuffing by 8 followed by the interpolation filter raises 4 samples per symbol to
-        ' 32.
+        ' 32, and at 2 Msym/s 8 samples per symbol to 64.
         RawSamples.FreqSamples = Upsample(8, RawSamples.FreqSamples, True)
         RawSamples.MagSamples = Upsample(8, RawSamples.MagSamples, True)
 
-        OverSampleBy = 32
+        OverSampleBy = 8 * MT8852B_HW_OverSample
         ' Example at 1 Msym/s: 8880 * (32 / 4) = 71040.
         SampleLength = MT8852B_Samples * (OverSampleBy / MT8852B_HW_OverSample)
 

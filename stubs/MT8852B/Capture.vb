@@ -1,6 +1,6 @@
 ' Stand-in for the Anritsu MT8852B tester (a device): capture samples. The transmitter's burst as last
-' commanded, as the tester's receiver sees it, 4 samples a symbol at the capture rate (4 MS/s, or
-' 8 MS/s for an LE 2M capture type): GFSK (BT 0.5, +-250 kHz at LE 1M, +-500 kHz at LE 2M) starting
+' commanded, as the tester's receiver sees it, at the capture rate (4 MS/s, or 16 MS/s for an LE 2M
+' capture type): GFSK (BT 0.5, +-250 kHz at LE 1M, +-500 kHz at LE 2M) starting
 ' 20 us into the capture, at tx.LevelDbm, with noise near -90 dBm around it. A sample is 4 bytes: the
 ' frequency deviation in 0.1 kHz, then the magnitude in 0.01 dBm, each a signed 16-bit little-endian
 ' number (the layout RawMagFreqData.SampleBlock reads).
@@ -8,7 +8,7 @@ Public Module Capture
 
     Public Function Samples(ByVal tx As Transmitter, ByVal count As Integer) As Byte()
         Dim symbolRate As Double = If(tx.Phy = "2LE", 2000000.0, 1000000.0)
-        Dim perSymbol As Double = If(tx.CaptureType = "2LE", 8000000.0, 4000000.0) / symbolRate
+        Dim perSymbol As Double = If(tx.CaptureType = "2LE", 16000000.0, 4000000.0) / symbolRate
         Dim symbols As Integer() = If(tx.Active, Burst(tx), New Integer() {})
         Dim deviation As Double = 250 * symbolRate / 1000000.0
         Dim noise As New Random

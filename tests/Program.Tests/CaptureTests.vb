@@ -52,7 +52,21 @@ Public Class CaptureTests
         Dim crc As New BinaryUtils.CRC(24, &H65BUL)
         Dim pdu As Byte() = New Byte() {0, 37}.Concat(Prbs9Payload.Split(" "c).Select(Function(b) Convert.ToByte(b, 16))).ToArray
         ' The length field 0x25 is shown plus one.
-        Assert.Equal("71764129|00|0x26 (38 )|" & Prbs9Payload & "|" & crc.GenerateCRC(pdu, &H555555UI).ToString("X6"), Shown())
+        Dim expected As String = "71764129|00|0x26 (38 )|" & Prbs9Payload & "|" & crc.GenerateCRC(pdu, &H555555UI).ToString("X6")
+        Assert.Equal(expected, Shown())
+        ' LE 2M: the tester gives 8 samples a symbol.
+        main.LE_2_Radio_TX_CheckedChanged(Nothing, Nothing)
+        server.DUT.Phy = "2LE"
+        server.DUT.CaptureType = "2LE"
+        Try
+            CaptureFromDevice("PRBS9", 37)
+            Assert.False(CRCHasFailed)
+            Assert.Equal(expected, Shown())
+        Finally
+            main.LE_1_Radio_TX_CheckedChanged(Nothing, Nothing)
+            server.DUT.Phy = "BLE"
+            server.DUT.CaptureType = "BLE"
+        End Try
     End Sub
 
     <Fact>
