@@ -93,7 +93,7 @@ Public Class LESSConfig
         _TestFER = Double.Parse(_gpib.Query("LESSCFG? " & _ScriptNumber & ",FERLIM").Split(","c)(2), locale.NumberFormat)
 
         ' Any value other than exactly "ON" reads as False.
-        _Dirty = IIf(_gpib.Query("LESSCFG? " & _ScriptNumber & ", DIRTYTX").Split(","c)(2) = "ON", True, False)
+        _Dirty = IIf(_gpib.Query("LESSCFG? " & _ScriptNumber & ", DIRTYTX").Split(","c)(2).Trim = "ON", True, False)
 
         Dim ProceedInfo As Boolean = False
 

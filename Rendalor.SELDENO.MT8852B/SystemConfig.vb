@@ -168,7 +168,7 @@ Public Class SystemConfig
         ' If the reply lacks this prefix, EUTAddress keeps its previous value. An unrecognised
         ' source name falls back to EUTAddrSrcNone.
         If (ResponseString.Contains("SYSCFG EUTSRCE,")) Then
-            EUTAddr = ResponseString.Split(",")(1)
+            EUTAddr = ResponseString.Split(",")(1).Trim
             Select Case EUTAddr
                 Case "USB"
                     EUTAddress = EUTAddressSource.EUTAddrSrcUSB
@@ -216,19 +216,17 @@ Public Class SystemConfig
 
         ResponseString = _gpib.Query("SYSCFG? USBADAPTOR,PORT")
         If ResponseString.Contains("SYSCFG USBADAPTOR,PORT,") Then
-            PortStr = ResponseString.Split(",")(2)
-            _USBPort = Val(PortStr)
+            PortStr = ResponseString.Split(",")(2).Trim
             Select Case PortStr
-                Case Rendalor.SELDENO.MT8852B.USBPort.A
-                    ResponseString = "A"
-                Case Rendalor.SELDENO.MT8852B.USBPort.B
-                    ResponseString = "B"
-                Case Rendalor.SELDENO.MT8852B.USBPort.C
-                    ResponseString = "C"
-                Case Rendalor.SELDENO.MT8852B.USBPort.D
-                    ResponseString = "D"
+                Case "A"
+                    _USBPort = Rendalor.SELDENO.MT8852B.USBPort.A
+                Case "B"
+                    _USBPort = Rendalor.SELDENO.MT8852B.USBPort.B
+                Case "C"
+                    _USBPort = Rendalor.SELDENO.MT8852B.USBPort.C
+                Case "D"
+                    _USBPort = Rendalor.SELDENO.MT8852B.USBPort.D
             End Select
-            _gpib.Write("SYSCFG USBADAPTOR,PORT," & ResponseString)
         End If
 
         ResponseString = _gpib.Query("SYSCFG? CONFIG,RANGE")
@@ -422,6 +420,7 @@ Public Class SystemConfig
             Me.ScriptNumber = SavedSystemConfig.ScriptNumber
             Me.StopOnTestFail = SavedSystemConfig.StopOnTestFail
             Me.USBPort = SavedSystemConfig.USBPort
+            Me.handshaking = SavedSystemConfig.handshaking
             Return True
         Catch exp As Exception
             Return False

@@ -21,7 +21,7 @@ Public Class Tester
         "LEMPCFG RX NUMPKTS,1500 TXPWR,-10 FERLIM,30.8",
         "LEPRICFG - MRXFREQ,FREQ,2440000000 NUMPKTS,1500 NUMCYC,3 PKTNUMMODE,RANDOM TXPWR,-30 LOWPERLIM,50 HIGHPERLIM,65.4",
         "LEPSCFG TX NUMPKTS,10 REFPWRLIM,0.25 SLOTPWRLIM,0.25 CTESLOT,1US,FALSE CTESLOT,2US,TRUE NUMANT,2 NUMANTMODE,Manual ANTSWPAT,A"}
-    Private Shared ReadOnly SystemDefaults As String() = {"EUTSRCE,USB", "EUTRS232,115200", "EUTHANDSHAKE,NONE", "USBADAPTOR,PORT,0",
+    Private Shared ReadOnly SystemDefaults As String() = {"EUTSRCE,USB", "EUTRS232,115200", "EUTHANDSHAKE,NONE", "USBADAPTOR,PORT,A",
         "CONFIG,RANGE,AUTO", "CONFIG,FILTER,1.3MHZ", "SCPTSET,LPSTFAIL,OFF", "SCPTSET,LPCONT,OFF", "SCPTSET,LOOPCNT,1"}
     Private Shared ReadOnly Number As New Regex("^([+-]?(?:\d+\.?\d*|\.\d+)(?:E[+-]?\d+)?)\s*(MHZ|KHZ|HZ|DBM|DB)?$", RegexOptions.IgnoreCase)
 
@@ -193,8 +193,6 @@ Public Class Tester
         Dim key As String = header & " " & String.Join(",", tokens.Take(count)).ToUpperInvariant
         Dim value As String = String.Join(",", tokens.Skip(count))
         If header = "SYSCFG" Then
-            ' The adaptor port is written as a letter and read back as its index.
-            If key = "SYSCFG USBADAPTOR,PORT" AndAlso value Like "[A-Da-d]" Then value = (AscW(value.ToUpperInvariant) - AscW("A")).ToString
             table(key) = value
         Else
             table(key) = Convert(value)

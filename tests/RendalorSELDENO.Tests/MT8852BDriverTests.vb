@@ -13,7 +13,8 @@ Public Class MT8852BDriverTests
 
     <Fact>
     Public Sub ScriptConfigurationOfEachTestComesBackOnLoad()
-        Dim s As Script = standIn.Connect().Script(4)
+        Dim tester As Instrument = standIn.Connect()
+        Dim s As Script = tester.Script(4)
         s.ScriptName = "ROUNDTRIP"
         s.LEOPConfig.NumberOfPackets = 25
         s.LEOPConfig.TestAverageHigh = 8
@@ -37,8 +38,16 @@ Public Class MT8852BDriverTests
         s.Offsets.Mode = PathOffsetModes.FixedOffset
         s.Offsets.FixedOffset = -3.5
         s.Save()
+        tester.System.EUTAddress = EUTAddressSource.EUTAddrSrcUSBADAPTOR_2_Wire
+        tester.System.USBPort = USBPort.C
+        tester.System.Save()
+        tester.System.SaveUSBPort()
 
-        Dim back As Script = standIn.Connect().Script(4)
+        ' Connecting reads the system settings back.
+        Dim again As Instrument = standIn.Connect()
+        Assert.Equal(EUTAddressSource.EUTAddrSrcUSBADAPTOR_2_Wire, again.System.EUTAddress)
+        Assert.Equal(USBPort.C, again.System.USBPort)
+        Dim back As Script = again.Script(4)
         back.Load()
         Assert.Equal("ROUNDTRIP", back.ScriptName)
         Assert.Equal(25L, back.LEOPConfig.NumberOfPackets)

@@ -104,7 +104,7 @@ Public Class MT8852BRulesTests
     <Fact>
     Public Sub SystemConfigFileKeepsSettingsAndRefusesABadScriptNumber()
         Dim saved As New SystemConfig With {.EUTAddress = EUTAddressSource.USBAdaptor, .BaudRate = BaudRates.baud115200,
-            .Range = Ranges.Range4, .LoopCount = 7, .USBPort = USBPort.C, .ScriptNumber = 5}
+            .Range = Ranges.Range4, .LoopCount = 7, .USBPort = USBPort.C, .ScriptNumber = 5, .handshaking = handshaking.NONE}
         saved.SaveCfgToFile()
         Dim loaded As New SystemConfig
         Assert.True(loaded.LoadCfgFromFile())
@@ -114,6 +114,7 @@ Public Class MT8852BRulesTests
         Assert.Equal(7, loaded.LoopCount)
         Assert.Equal(USBPort.C, loaded.USBPort)
         Assert.Equal(5, loaded.ScriptNumber)
+        Assert.Equal(handshaking.NONE, loaded.handshaking)
         Dim path As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\Rendalor\BLE\MT8852B_SystemConfig.xml"
         IO.File.WriteAllText(path, IO.File.ReadAllText(path).Replace("<ScriptNumber>5<", "<ScriptNumber>11<"))
         Assert.False(New SystemConfig().LoadCfgFromFile())
