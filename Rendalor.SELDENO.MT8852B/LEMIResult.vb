@@ -14,11 +14,10 @@ Public Class LEMIResult
     ''' </summary>
     Private locale As New CultureInfo("en-GB")
     ''' <summary>
-    ''' Shared by every instance. Each SetResult call resets it, and both report methods read it, so
-    ''' a report follows the reply format of the most recent parse by any instance, not necessarily
-    ''' this one.
+    ''' Each SetResult call resets it, and both report methods read it, so a report follows the
+    ''' reply format of this instance's most recent parse.
     ''' </summary>
-    Public Shared BLR_New_Results As Boolean = False
+    Public BLR_New_Results As Boolean = False
 
         Public ReadOnly Property F1Avg() As Double
             Get

@@ -139,7 +139,8 @@ Public Class LEMIResults
     ''' </summary>
     Public Function Detail() As String
         Dim sb As String = CStr(0)
-        If LEMIResult.BLR_New_Results Then
+        ' The rows follow the layout of the high channel, the last one LoadAllResults reads.
+        If Results(TestCaseFreqConfig.FREQS.HIGHFREQ).BLR_New_Results Then
             sb = "<table border='0' width='100%'><tr><td><font size='2'>&nbsp;</font></td></tr>" & _
                 "<tr><td><font size='2'>'F1avg'</font></td></tr>" & _
                 "<tr><td><font size='2'>'F1max'</font></td></tr>" & _
@@ -195,7 +196,7 @@ Public Class LEMIResults
                 "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
                 "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _
                 "<tr><td><font size='2'>&nbsp;</font></td></tr></table>"
-        ElseIf LEMIResult.BLR_New_Results Then
+        ElseIf Results(TestCaseFreqConfig.FREQS.HIGHFREQ).BLR_New_Results Then
             symbol = "<table border='0' width='100%'><tr><td><font size='2'><u>Limits</u></font></td></tr>" & _
                 "<tr><td><font size='2'>" & limits.f1avgMin & " kHz &le; F1avg &le; " & limits.f1avgMax & " kHz</font></td></tr>" & _
                 "<tr><td><font size='2'>&nbsp;</font></td></tr>" & _

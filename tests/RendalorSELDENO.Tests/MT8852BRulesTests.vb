@@ -38,13 +38,16 @@ Public Class MT8852BRulesTests
     <Fact>
     Public Sub ModulationLineTellsLongRangeShortLayoutByLength()
         Dim r As New LEMIResult
+        Dim lr8 As New LEMIResult
         Assert.True(r.SetResult("LEMI0,TRUE,260000,250000,220000,210000,0.88,0,10,0,10,PASS,0"))
         Assert.Equal(250000.0, r.F1Avg)
         Assert.Equal(0.88, r.F2F1Ratio)
-        Assert.False(LEMIResult.BLR_New_Results)
-        Assert.True(r.SetResult("LEMILR80,TRUE,260000,250000,240000,1,10,0,10,PASS,0"))
-        Assert.Equal(240000.0, r.F1MaxLower)
-        Assert.True(LEMIResult.BLR_New_Results)
+        Assert.False(r.BLR_New_Results)
+        Assert.True(lr8.SetResult("LEMILR80,TRUE,260000,250000,240000,1,10,0,10,PASS,0"))
+        Assert.Equal(240000.0, lr8.F1MaxLower)
+        Assert.True(lr8.BLR_New_Results)
+        ' Another result's short form leaves this one's layout as it was.
+        Assert.False(r.BLR_New_Results)
         Assert.False(r.SetResult("LEMI0,TRUE,260000,250000,220000,210000,0.88,0,10,0,10,PASS"))
         Assert.False(r.Valid)
         Assert.False(r.SetResult("LEMI1,TRUE,260000,250000,220000,210000,0.88,0,10,0,10,PASS,0"))
