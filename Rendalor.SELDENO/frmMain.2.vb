@@ -168,11 +168,13 @@ Partial Public Class frmMain
                         Case 5
                             RawSamples.FreqSamples(LoopCount) = Single.Parse(String.Format("{0}.{1}", DataArray(1), DataArray(2)), System.Globalization.CultureInfo.InvariantCulture)
                             RawSamples.MagSamples(LoopCount) = Single.Parse(String.Format("{0}.{1}", DataArray(3), DataArray(4)), System.Globalization.CultureInfo.InvariantCulture)
-                        ' Only one value was split: a third field above 10 is taken as the
-                        ' frequency's fraction, otherwise the frequency is whole and the magnitude
-                        ' carries the fraction.
+                        ' Only one value was split. A fraction is written with no sign and no
+                        ' trailing zero, so a last field with either is the whole magnitude after
+                        ' the frequency's fraction. Otherwise a third field above 10 is taken as
+                        ' the frequency's fraction, and else the frequency is whole and the
+                        ' magnitude carries the fraction.
                         Case 4
-                            If DataArray(2) > 10 Then
+                            If DataArray(3).StartsWith("-") OrElse DataArray(3).EndsWith("0") OrElse DataArray(2) > 10 Then
                                 RawSamples.FreqSamples(LoopCount) = Single.Parse(String.Format("{0}.{1}", DataArray(1), DataArray(2)), System.Globalization.CultureInfo.InvariantCulture)
                                 RawSamples.MagSamples(LoopCount) = Single.Parse(String.Format("{0}.0", DataArray(3)), System.Globalization.CultureInfo.InvariantCulture)
                             Else

@@ -83,9 +83,18 @@ Public Class CaptureTests
         contents.lblCRC.Text = ""
         AcceptDialog(file)
         main.menuLoadCapData.PerformClick()
-        IO.File.Delete(file)
         Assert.Equal(decoded, Shown())
         Assert.False(CRCHasFailed)
+        ' Rows saved with a decimal comma: -7.5 kHz at -81 dBm, 12.5 kHz at 0 dBm.
+        Dim lines As String() = IO.File.ReadAllLines(file)
+        lines(3) = "0,-7,5,-81"
+        lines(4) = "1,12,5,0"
+        IO.File.WriteAllLines(file, lines)
+        AcceptDialog(file)
+        main.menuLoadCapData.PerformClick()
+        IO.File.Delete(file)
+        Assert.Equal({-7.5, 12.5}, RawSamples.FreqSamples.Take(2))
+        Assert.Equal({-81.0, 0.0}, RawSamples.MagSamples.Take(2))
     End Sub
 
     <Fact>
