@@ -1,6 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports visa32cs
 Imports Rendalor.SELDENO.SerialIO
 
 Partial Public Class frmMain
